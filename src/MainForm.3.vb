@@ -37,7 +37,7 @@ Partial Public Class MainForm
                     Me.UserPort1.SelectedPort.BaudRate = userBitRate
                     Me.UserPort1.SelectedPort.Handshake = userHandshake
                     RS232 = Not userInterfaceType                              'if userInterfaceType = "0" means RS232; otherwise RS485
-                    My.Settings.InterfaceType = RS232
+                    My.Settings.InterfaceType = userInterfaceType
                     ' Bus-wide menus and the device selector are enabled only in RS-485 mode.
                     If RS232 Then
                         SynchroniseAllToolStripMenuItem.Enabled = False
@@ -309,6 +309,24 @@ Partial Public Class MainForm
     Private Sub rtbMonitor_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rtbMonitor.TextChanged
         ' Runs on every text change, including changes made by code such as TrimTextBoxContents.
         ProcessTextboxInput()
+    End Sub
+
+    ' Set by rtbMonitor_KeyPress when the user types a character other than Backspace.
+    Private userKeyPending As Boolean
+
+    ''' <summary>
+    ''' Sends what the user typed in the terminal since the last change. Text appended or
+    ''' trimmed by code, and deletions (Backspace is sent by rtbMonitor_KeyPress), only move
+    ''' userInputIndex to the end.
+    ''' </summary>
+    Private Sub ProcessTextboxInput()
+        Dim typed As String = ""
+        If userKeyPending AndAlso rtbMonitor.TextLength > userInputIndex Then
+            typed = rtbMonitor.Text.Substring(userInputIndex)
+        End If
+        userKeyPending = False
+        userInputIndex = rtbMonitor.TextLength
+        If typed.Length > 0 Then UserPort1.WriteToComPort(typed.Replace(vbLf, vbCrLf))
     End Sub
 
     ' ***************************************************************************************

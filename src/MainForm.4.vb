@@ -196,7 +196,7 @@ Partial Public Class MainForm
             ' run. In RS-485 mode that handler can refuse a device that is not present on the
             ' bus and fall back to CurDevIndexTmp. SavedDevInd must also be less than the item
             ' count, or the assignment throws.
-            ToolStripComboBox1.SelectedIndex = Settings.Default.SavedDevInd
+            ToolStripComboBox1.SelectedIndex = My.Settings.SavedDevInd
             strCurrentAddress = ToolStripComboBox1.SelectedItem
             CurDevInd = ToolStripComboBox1.SelectedIndex
             CurDevIndexTmp = CurDevInd
@@ -479,6 +479,8 @@ Partial Public Class MainForm
         ' Only Backspace, code 8, is forwarded to the port from this handler.
         If KeyCode = 8 Then
             UserPort1.WriteToComPort(Chr(8))
+        Else
+            userKeyPending = True
         End If
 
     End Sub

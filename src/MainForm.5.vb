@@ -9,26 +9,26 @@ Partial Public Class MainForm
         If RunPIupdateActive = False Then
             RunPIupdateActive = True
             rtbMonitor.Visible = False
-            MainForm.mnu_Commands_OpenTerminal.Text = "Open Terminal"
-            MainForm.RunPIUpdateCurrentToolStripMenuItem.Text = "Stop PI Update (Current)"
-            MainForm.ToolsToolStripMenuItem1.Enabled = False
-            MainForm.PropertiesToolStripMenuItem.Enabled = False
-            MainForm.mnuCommands_OpenOrClosePort1.Enabled = False
-            MainForm.mnu_Commands_OpenTerminal.Enabled = False
+            Me.mnu_Commands_OpenTerminal.Text = "Open Terminal"
+            Me.RunPIUpdateCurrentToolStripMenuItem.Text = "Stop PI Update (Current)"
+            Me.ToolsToolStripMenuItem1.Enabled = False
+            Me.PropertiesToolStripMenuItem.Enabled = False
+            Me.mnuCommands_OpenOrClosePort1.Enabled = False
+            Me.mnu_Commands_OpenTerminal.Enabled = False
 
-            MainForm.ToolStripComboBox1.Enabled = False
+            Me.ToolStripComboBox1.Enabled = False
 
-            MainForm.ToolStripButton1.Enabled = False
-            MainForm.ToolStripButton11.Enabled = False
-            MainForm.OpenToolStripButton.Enabled = False
-            MainForm.ToolStripButton2.Enabled = False
-            MainForm.ToolStripButton3.Enabled = False
-            MainForm.ToolStripButton5.Enabled = False
-            MainForm.ToolStripButton6.Enabled = False
-            MainForm.ToolStripButton7.Enabled = False
-            MainForm.ToolStripButton8.Enabled = False
-            MainForm.ToolStripButton9.Enabled = False
-            MainForm.ToolStripButton10.Enabled = False
+            Me.ToolStripButton1.Enabled = False
+            Me.ToolStripButton11.Enabled = False
+            Me.OpenToolStripButton.Enabled = False
+            Me.ToolStripButton2.Enabled = False
+            Me.ToolStripButton3.Enabled = False
+            Me.ToolStripButton5.Enabled = False
+            Me.ToolStripButton6.Enabled = False
+            Me.ToolStripButton7.Enabled = False
+            Me.ToolStripButton8.Enabled = False
+            Me.ToolStripButton9.Enabled = False
+            Me.ToolStripButton10.Enabled = False
 
             ' The device is synchronised before the read timer interval is set.
             SyncCurrent()
@@ -39,13 +39,13 @@ Partial Public Class MainForm
                 tmrPIRead.Interval = 500
             End If
 
-            MainForm.SynchroniseCurrentToolStripMenuItem.Enabled = False
-            MainForm.SynchroniseAllToolStripMenuItem.Enabled = False
-            MainForm.RunPIUpdateAllToolStripMenuItem.Enabled = False
-            MainForm.GlobalCommandsToolStripMenuItem.Enabled = False
-            MainForm.FileToolStripMenuItem.Enabled = False
-            MainForm.RunProgramSetPointToolStripMenuItem.Enabled = False
-            MainForm.GasMixtureToolStripMenuItem.Enabled = False
+            Me.SynchroniseCurrentToolStripMenuItem.Enabled = False
+            Me.SynchroniseAllToolStripMenuItem.Enabled = False
+            Me.RunPIUpdateAllToolStripMenuItem.Enabled = False
+            Me.GlobalCommandsToolStripMenuItem.Enabled = False
+            Me.FileToolStripMenuItem.Enabled = False
+            Me.RunProgramSetPointToolStripMenuItem.Enabled = False
+            Me.GasMixtureToolStripMenuItem.Enabled = False
             ' Zero forces the diagnostic events list to be rebuilt on the first reading.
             EventCodeHold = 0
             btnPILogControl.Visible = True
@@ -55,7 +55,7 @@ Partial Public Class MainForm
             TAlarmStatusHold = "D"
             PAlarmStatusHold = "D"
 
-            MainForm.ToolStripButton4.Checked = True
+            Me.ToolStripButton4.Checked = True
             GroupBox1.Visible = True
             GroupBox2.Visible = True
             btnAlarmC.Visible = True
@@ -80,23 +80,23 @@ Partial Public Class MainForm
             RunPIupdateActive = False
             GroupBox3.Visible = False
             Me.Width = 640
-            MainForm.RunPIUpdateCurrentToolStripMenuItem.Text = "Run PI Update (Current)"
-            MainForm.ToolsToolStripMenuItem1.Enabled = True
-            MainForm.PropertiesToolStripMenuItem.Enabled = True
-            MainForm.mnuCommands_OpenOrClosePort1.Enabled = True
-            MainForm.mnu_Commands_OpenTerminal.Enabled = True
-            MainForm.SynchroniseCurrentToolStripMenuItem.Enabled = True
-            MainForm.ToolStripButton1.Enabled = True
-            MainForm.ToolStripButton11.Enabled = True
-            MainForm.OpenToolStripButton.Enabled = True
-            MainForm.ToolStripButton2.Enabled = True
-            MainForm.ToolStripButton3.Enabled = True
-            MainForm.ToolStripButton5.Enabled = True
-            MainForm.ToolStripButton6.Enabled = True
-            MainForm.ToolStripButton7.Enabled = True
-            MainForm.ToolStripButton8.Enabled = True
-            MainForm.ToolStripButton9.Enabled = True
-            MainForm.ToolStripButton10.Enabled = True
+            Me.RunPIUpdateCurrentToolStripMenuItem.Text = "Run PI Update (Current)"
+            Me.ToolsToolStripMenuItem1.Enabled = True
+            Me.PropertiesToolStripMenuItem.Enabled = True
+            Me.mnuCommands_OpenOrClosePort1.Enabled = True
+            Me.mnu_Commands_OpenTerminal.Enabled = True
+            Me.SynchroniseCurrentToolStripMenuItem.Enabled = True
+            Me.ToolStripButton1.Enabled = True
+            Me.ToolStripButton11.Enabled = True
+            Me.OpenToolStripButton.Enabled = True
+            Me.ToolStripButton2.Enabled = True
+            Me.ToolStripButton3.Enabled = True
+            Me.ToolStripButton5.Enabled = True
+            Me.ToolStripButton6.Enabled = True
+            Me.ToolStripButton7.Enabled = True
+            Me.ToolStripButton8.Enabled = True
+            Me.ToolStripButton9.Enabled = True
+            Me.ToolStripButton10.Enabled = True
             GroupBox1.Visible = False
             GroupBox2.Visible = False
 
@@ -107,18 +107,18 @@ Partial Public Class MainForm
             ' These items are RS-485 only. They are re-enabled only when the saved interface is
             ' RS-485 (InterfaceType True).
             If (My.Settings.InterfaceType = True) Then
-                MainForm.SynchroniseAllToolStripMenuItem.Enabled = True
-                MainForm.RunPIUpdateAllToolStripMenuItem.Enabled = True
-                MainForm.RS485BusConfigurationToolStripMenuItem.Enabled = True
-                MainForm.HWRS485AddressToolStripMenuItem.Enabled = True
-                MainForm.GlobalCommandsToolStripMenuItem.Enabled = True
-                MainForm.GasMixtureToolStripMenuItem.Enabled = True
-                MainForm.ToolStripComboBox1.Enabled = True
+                Me.SynchroniseAllToolStripMenuItem.Enabled = True
+                Me.RunPIUpdateAllToolStripMenuItem.Enabled = True
+                Me.RS485BusConfigurationToolStripMenuItem.Enabled = True
+                Me.HWRS485AddressToolStripMenuItem.Enabled = True
+                Me.GlobalCommandsToolStripMenuItem.Enabled = True
+                Me.GasMixtureToolStripMenuItem.Enabled = True
+                Me.ToolStripComboBox1.Enabled = True
             End If
-            MainForm.FileToolStripMenuItem.Enabled = True
+            Me.FileToolStripMenuItem.Enabled = True
             ' Program set point stays disabled until at least one valid step has been loaded.
             If (LoadPSP.ValidStepCounter > 0) Then
-                MainForm.RunProgramSetPointToolStripMenuItem.Enabled = True
+                Me.RunProgramSetPointToolStripMenuItem.Enabled = True
             End If
             txtEvRegister.Visible = False
             lblDEventsList.Visible = False
@@ -132,7 +132,7 @@ Partial Public Class MainForm
             PILogRecActive = False
             tmrPIRecord.Stop()
             tmrPIRecord.Enabled = False
-            MainForm.ToolStripButton4.Checked = False
+            Me.ToolStripButton4.Checked = False
         End If
     End Sub
 
@@ -167,13 +167,13 @@ Partial Public Class MainForm
         MyDataRow("Tag Name") = myDeviceName(CurDevInd)
         MyDataRow("Set Point") = allPiDevices(CurDevInd).SetPoint
         MyDataRow("Flow Rate") = allPiDevices(CurDevInd).VolFlow & " " & allGiDevices(CurDevInd).VolFlowUnits
-        EVtotalUnits = GetVolumeBasedEU(allGiDevices(CurDevInd).VolFlowUnits)
+        EVtotalUnits = Total1Panel.GetVolumeBasedEU(allGiDevices(CurDevInd).VolFlowUnits)
         MyDataRow("Totalizer") = allPiDevices(CurDevInd).Total1Reading & " " & EVtotalUnits
         MyDataRow("F Alarm") = allPiDevices(CurDevInd).FlowAlarmReading
         DeviceNum(0).Text = CurDevInd + 1
         TagName(0).Text = myDeviceName(CurDevInd)
         FlowRate(0).Text = allPiDevices(CurDevInd).VolFlow & " " & allGiDevices(CurDevInd).VolFlowUnits
-        EVtotalUnits = GetVolumeBasedEU(allGiDevices(CurDevInd).VolFlowUnits)
+        EVtotalUnits = Total1Panel.GetVolumeBasedEU(allGiDevices(CurDevInd).VolFlowUnits)
         Totalizer(0).Text = allPiDevices(CurDevInd).Total1Reading & " " & EVtotalUnits
         FlowAlarm(0).Text = allPiDevices(CurDevInd).FlowAlarmReading
 
@@ -454,34 +454,34 @@ Partial Public Class MainForm
         If RunAllPIupdateActive = False Then
             RunAllPIupdateActive = True
             rtbMonitor.Visible = False
-            MainForm.mnu_Commands_OpenTerminal.Text = "Open Terminal"
-            MainForm.RunPIUpdateAllToolStripMenuItem.Text = "Stop PI Update (All)"
-            MainForm.ToolsToolStripMenuItem1.Enabled = False
-            MainForm.PropertiesToolStripMenuItem.Enabled = False
-            MainForm.mnuCommands_OpenOrClosePort1.Enabled = False
-            MainForm.mnu_Commands_OpenTerminal.Enabled = False
-            MainForm.RunPIUpdateCurrentToolStripMenuItem.Enabled = False
-            MainForm.GlobalCommandsToolStripMenuItem.Enabled = False
-            MainForm.ToolStripComboBox1.Enabled = False
+            Me.mnu_Commands_OpenTerminal.Text = "Open Terminal"
+            Me.RunPIUpdateAllToolStripMenuItem.Text = "Stop PI Update (All)"
+            Me.ToolsToolStripMenuItem1.Enabled = False
+            Me.PropertiesToolStripMenuItem.Enabled = False
+            Me.mnuCommands_OpenOrClosePort1.Enabled = False
+            Me.mnu_Commands_OpenTerminal.Enabled = False
+            Me.RunPIUpdateCurrentToolStripMenuItem.Enabled = False
+            Me.GlobalCommandsToolStripMenuItem.Enabled = False
+            Me.ToolStripComboBox1.Enabled = False
 
-            MainForm.ToolStripButton1.Enabled = False
-            MainForm.ToolStripButton11.Enabled = False
-            MainForm.OpenToolStripButton.Enabled = False
-            MainForm.ToolStripButton2.Enabled = False
-            MainForm.ToolStripButton3.Enabled = False
-            MainForm.ToolStripButton4.Enabled = False
-            MainForm.ToolStripButton5.Enabled = False
-            MainForm.ToolStripButton6.Enabled = False
-            MainForm.ToolStripButton7.Enabled = False
-            MainForm.ToolStripButton8.Enabled = False
-            MainForm.ToolStripButton9.Enabled = False
-            MainForm.ToolStripButton10.Enabled = False
+            Me.ToolStripButton1.Enabled = False
+            Me.ToolStripButton11.Enabled = False
+            Me.OpenToolStripButton.Enabled = False
+            Me.ToolStripButton2.Enabled = False
+            Me.ToolStripButton3.Enabled = False
+            Me.ToolStripButton4.Enabled = False
+            Me.ToolStripButton5.Enabled = False
+            Me.ToolStripButton6.Enabled = False
+            Me.ToolStripButton7.Enabled = False
+            Me.ToolStripButton8.Enabled = False
+            Me.ToolStripButton9.Enabled = False
+            Me.ToolStripButton10.Enabled = False
             AllDevSynchronized = False
-            MainForm.SynchroniseCurrentToolStripMenuItem.Enabled = False
-            MainForm.SynchroniseAllToolStripMenuItem.Enabled = False
-            MainForm.FileToolStripMenuItem.Enabled = False
-            MainForm.RunProgramSetPointToolStripMenuItem.Enabled = False
-            MainForm.GasMixtureToolStripMenuItem.Enabled = False
+            Me.SynchroniseCurrentToolStripMenuItem.Enabled = False
+            Me.SynchroniseAllToolStripMenuItem.Enabled = False
+            Me.FileToolStripMenuItem.Enabled = False
+            Me.RunProgramSetPointToolStripMenuItem.Enabled = False
+            Me.GasMixtureToolStripMenuItem.Enabled = False
             ' All 64 slots are marked -1 before SyncAllActiveDev runs, so a slot it does not fill
             ' never keeps an index from an earlier run.
             For ik = 0 To 63
@@ -491,13 +491,13 @@ Partial Public Class MainForm
 
             '' read update time from Settings Dialog
             If (savedPVSampleInt >= 250) Then
-                MainForm.tmrAllPIRead.Interval = savedPVSampleInt
+                Me.tmrAllPIRead.Interval = savedPVSampleInt
             Else
-                MainForm.tmrAllPIRead.Interval = 200  ' minimum allowed time
+                Me.tmrAllPIRead.Interval = 200  ' minimum allowed time
             End If
             AllPIallRead = False
-            MainForm.GroupBox3.Text = "Controllers PI Data"
-            MainForm.GroupBox3.Visible = True
+            Me.GroupBox3.Text = "Controllers PI Data"
+            Me.GroupBox3.Visible = True
 
 
             EventCodeHold = 0
@@ -519,39 +519,39 @@ Partial Public Class MainForm
             GroupBox3.Visible = False
             Me.Width = 640
             GroupBox3.Width = 608
-            MainForm.RunPIUpdateAllToolStripMenuItem.Text = "Run PI Update (All)"
-            MainForm.ToolsToolStripMenuItem1.Enabled = True
-            MainForm.PropertiesToolStripMenuItem.Enabled = True
-            MainForm.mnuCommands_OpenOrClosePort1.Enabled = True
-            MainForm.mnu_Commands_OpenTerminal.Enabled = True
-            MainForm.SynchroniseCurrentToolStripMenuItem.Enabled = True
-            MainForm.ToolStripButton1.Enabled = True
-            MainForm.ToolStripButton11.Enabled = True
-            MainForm.OpenToolStripButton.Enabled = True
-            MainForm.RunPIUpdateCurrentToolStripMenuItem.Enabled = True
-            MainForm.ToolStripButton2.Enabled = True
-            MainForm.ToolStripButton3.Enabled = True
-            MainForm.ToolStripButton4.Enabled = True
-            MainForm.ToolStripButton5.Enabled = True
-            MainForm.ToolStripButton6.Enabled = True
-            MainForm.ToolStripButton7.Enabled = True
-            MainForm.ToolStripButton8.Enabled = True
-            MainForm.ToolStripButton9.Enabled = True
-            MainForm.ToolStripButton10.Enabled = True
+            Me.RunPIUpdateAllToolStripMenuItem.Text = "Run PI Update (All)"
+            Me.ToolsToolStripMenuItem1.Enabled = True
+            Me.PropertiesToolStripMenuItem.Enabled = True
+            Me.mnuCommands_OpenOrClosePort1.Enabled = True
+            Me.mnu_Commands_OpenTerminal.Enabled = True
+            Me.SynchroniseCurrentToolStripMenuItem.Enabled = True
+            Me.ToolStripButton1.Enabled = True
+            Me.ToolStripButton11.Enabled = True
+            Me.OpenToolStripButton.Enabled = True
+            Me.RunPIUpdateCurrentToolStripMenuItem.Enabled = True
+            Me.ToolStripButton2.Enabled = True
+            Me.ToolStripButton3.Enabled = True
+            Me.ToolStripButton4.Enabled = True
+            Me.ToolStripButton5.Enabled = True
+            Me.ToolStripButton6.Enabled = True
+            Me.ToolStripButton7.Enabled = True
+            Me.ToolStripButton8.Enabled = True
+            Me.ToolStripButton9.Enabled = True
+            Me.ToolStripButton10.Enabled = True
             If (My.Settings.InterfaceType = True) Then
-                MainForm.SynchroniseAllToolStripMenuItem.Enabled = True
-                MainForm.RS485BusConfigurationToolStripMenuItem.Enabled = True
-                MainForm.HWRS485AddressToolStripMenuItem.Enabled = True
-                MainForm.GlobalCommandsToolStripMenuItem.Enabled = True
-                MainForm.GasMixtureToolStripMenuItem.Enabled = True
-                MainForm.GasMixtureToolStripMenuItem.Enabled = True
-                MainForm.ToolStripComboBox1.Enabled = True
+                Me.SynchroniseAllToolStripMenuItem.Enabled = True
+                Me.RS485BusConfigurationToolStripMenuItem.Enabled = True
+                Me.HWRS485AddressToolStripMenuItem.Enabled = True
+                Me.GlobalCommandsToolStripMenuItem.Enabled = True
+                Me.GasMixtureToolStripMenuItem.Enabled = True
+                Me.GasMixtureToolStripMenuItem.Enabled = True
+                Me.ToolStripComboBox1.Enabled = True
             End If
             If (LoadPSP.ValidStepCounter > 0) Then
-                MainForm.RunProgramSetPointToolStripMenuItem.Enabled = True
+                Me.RunProgramSetPointToolStripMenuItem.Enabled = True
             End If
 
-            MainForm.FileToolStripMenuItem.Enabled = True
+            Me.FileToolStripMenuItem.Enabled = True
 
             txtEvRegister.Visible = False
             lblDEventsList.Visible = False

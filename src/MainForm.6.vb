@@ -741,4 +741,14 @@ Partial Public Class MainForm
     Private Sub ValveTableLinToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ValveTableLinToolStripMenuItem.Click
         ValveTableLinearizer()
     End Sub
+
+    Private Sub ValveTableLinearizer()
+        If UserPort1.PortOpen = False Then
+            UserPort1.PortOpen = UserPort1.OpenComPort()
+            UserPort1.ReadyToTransmit = True
+            AccessForm("DisplayCurrentSettings", "", Color.Black)
+            AccessForm("DisplayStatus", "", Color.Black)
+        End If
+        VTL_Form.ShowDialog()
+    End Sub
 End Class

@@ -1,0 +1,3 @@
+Public Class DL_FromFile
+
+End Class

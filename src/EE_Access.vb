@@ -1,0 +1,4 @@
+Public Class EE_Access
+    Friend EE_Access_Active As Boolean
+
+End Class

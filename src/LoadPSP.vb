@@ -1,0 +1,4 @@
+Public Class LoadPSP
+    Friend ValidStepCounter As Integer
+
+End Class

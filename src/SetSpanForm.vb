@@ -1,0 +1,4 @@
+Public Class SetSpanForm
+    Friend ValveModeHold As String = "C"
+
+End Class
