@@ -1,0 +1,91 @@
+Imports System.Threading
+
+' Drives the program as a user does, in this test process: MainForm's default instance with its
+' Load run, menu items clicked with PerformClick, modal dialogs answered when they show. The
+' stand-in device runs on BELRATRA_PORT (default /dev/ttyUSB0), started by .ci/run.
+Module Harness
+
+    Friend ReadOnly DevicePort As String = If(Environment.GetEnvironmentVariable("BELRATRA_PORT"), "/dev/ttyUSB0")
+
+    ' The running program: started once, on the stand-in device's port, in RS-232 mode.
+    Friend Function Program() As MainForm
+        Dim form As MainForm = BelraTra.My.MyProject.Forms.MainForm
+        If Not form.Visible Then
+            BelraTra.My.MySettings.Default.ComPort = DevicePort
+            BelraTra.My.MySettings.Default.InterfaceType = False
+            BelraTra.My.MySettings.Default.OpenComPortOnStartup = False
+            form.Show()
+            Pump(200)
+        End If
+        Return form
+    End Function
+
+    ' Runs the message loop for a while.
+    Friend Sub Pump(ByVal ms As Integer)
+        Dim until As Date = Now.AddMilliseconds(ms)
+        Do
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop While Now < until
+    End Sub
+
+    ' Runs the message loop until the condition holds; False after the time-out.
+    Friend Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal timeoutMs As Integer = 10000) As Boolean
+        Dim until As Date = Now.AddMilliseconds(timeoutMs)
+        Do
+            Application.DoEvents()
+            If condition() Then Return True
+            Thread.Sleep(10)
+        Loop While Now < until
+        Return condition()
+    End Function
+
+    ' Waits until the program's transmit queue is empty and the last reply is in.
+    Friend Function Idle(Optional ByVal timeoutMs As Integer = 15000) As Boolean
+        Return WaitFor(Function() ComPorts.TxQueueTailIndex = 0 AndAlso Program().UserPort1.ReadyToTransmit, timeoutMs)
+    End Function
+
+    ' Once a visible form that matches shows up (a modal dialog, a message box), runs the action
+    ' on it, from the message loop of whatever is showing it.
+    Friend Sub WhenShown(ByVal match As Func(Of Form, Boolean), ByVal action As Action(Of Form))
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.Visible AndAlso match(f) Then
+                                           timer.Stop()
+                                           timer.Dispose()
+                                           action(f)
+                                           Return
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+    End Sub
+
+    Friend Sub WhenShown(Of T As Form)(ByVal action As Action(Of T))
+        WhenShown(Function(f) TypeOf f Is T, Sub(f) action(DirectCast(f, T)))
+    End Sub
+
+    ' Answers the next message box (MsgBox / MessageBox.Show) with the given result.
+    Friend Sub AnswerMessageBox(ByVal result As DialogResult)
+        WhenShown(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = result)
+    End Sub
+
+    ' Types the text into a control as the keyboard does: one WM_CHAR message a character, so
+    ' the control's KeyPress and TextChanged run as for a user.
+    Friend Sub TypeKeys(ByVal target As Control, ByVal text As String)
+        Dim wndProc = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For Each c As Char In text
+            wndProc.Invoke(target, New Object() {Message.Create(target.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
+            Application.DoEvents()
+        Next
+    End Sub
+
+    ' Opens the port the way every job does when it finds it closed.
+    Friend Sub OpenPort()
+        Dim form = Program()
+        If form.mnuCommands_OpenOrClosePort1.Text = "Open COM Port" Then form.mnuCommands_OpenOrClosePort1.PerformClick()
+        Assert.True(form.UserPort1.SelectedPort.IsOpen)
+    End Sub
+
+End Module
