@@ -11,11 +11,13 @@ Public Class PortTests
                                              d.SelectComPort(DevicePort)
                                              d.SelectBitRate(19200)
                                              d.txtRxTimeOut.Text = "1500"
+                                             d.chkMonitor.Checked = Not d.chkMonitor.Checked
                                              d.btnOK.PerformClick()
                                          End Sub)
         form.mnuProperties_PortSettings1.PerformClick()
         Assert.Equal(19200, form.UserPort1.SelectedPort.BaudRate)
         Assert.Equal(1500, form.tmrRxTimeOut.Interval)
+        Assert.Equal(form.MyPortSettingsDialog.chkMonitor.Checked, form.grbTRmonitor.Visible)
         Assert.Equal(19200, BelraTra.My.MySettings.Default.BitRate)
         Assert.Equal(DevicePort, BelraTra.My.MySettings.Default.ComPort)
     End Sub
@@ -73,6 +75,8 @@ Public Class PortTests
         TypeKeys(form.rtbMonitor, "f" & vbCr)
         ' The stand-in answers f with its flow value, which appears after the typed command.
         Assert.True(WaitFor(Function() Text.RegularExpressions.Regex.IsMatch(form.rtbMonitor.Text.Substring(start), "^f\n-?\d+\.\d+")), form.rtbMonitor.Text)
+        ' The Communication Monitor shows the line received.
+        Assert.Matches("^-?\d+\.\d+$", form.lblRs.Text)
         form.mnu_Commands_OpenTerminal.PerformClick()
         Assert.False(form.rtbMonitor.Visible)
     End Sub
