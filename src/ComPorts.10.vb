@@ -24,7 +24,7 @@ Partial Public Class ComPorts
 
         Dim PanelExists As Boolean = False
         ' check if FUC changes panel exists
-        If CopyFilePanel.panelInstance Is Nothing Then
+        If FUC_Panel.panelInstance Is Nothing Then
             PanelExists = False
         Else
             PanelExists = True

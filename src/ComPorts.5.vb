@@ -415,7 +415,7 @@ Partial Public Class ComPorts
                             Case "R"
                                 VarStatus = "Range Between H & L Flow"
                             Case "T"
-                                VarStatus = "Total reading > limit"
+                                VarStatus = "Tot reading > limit"
                             ' An unknown code is shown as "Disabled", but the raw code is still
                             ' stored for the device.
                             Case Else

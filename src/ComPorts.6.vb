@@ -695,7 +695,7 @@ Partial Public Class ComPorts
         Dim NoPanel As Boolean = False
         Dim NoEditPanel As Boolean
 
-        NoPanel = (CalibrationPanel.panelInstance Is Nothing)
+        NoPanel = (GasTablePanel.panelInstance Is Nothing)
         NoEditPanel = (CalibrationPanel.panelInstance Is Nothing)
 
 

@@ -265,7 +265,7 @@ Public Class Total1Panel
         ' Stopping first makes each start of the timer fire only once.
         Timer1.Stop()
         Timer1.Enabled = False
-        ComPorts.SendComandToTxQueue("t,1,r")
+        ComPorts.SendComandToTxQueue("t,r")
         RestoreCompleted = False
     End Sub
 
