@@ -96,6 +96,7 @@ Public Class CF_Import
                     End Using
 
                     TextBox1.Text = ""
+                    TextBox1.ForeColor = Color.Black
                     EE_Address = 0
                     Dim strMyRec As String
                     Dim intIndex As Integer
@@ -108,7 +109,6 @@ Public Class CF_Import
                         strMyRec = EE_Address & vbTab & CF_Export.myValue(intIndex) & vbNewLine
                         TextBox1.AppendText(strMyRec)
                         TextBox1.ScrollToCaret()
-                        TextBox1.ForeColor = Color.Black
                         EE_Address = EE_Address + 1
                         If intIndex = 63 Then EE_Address = 100
                     Next intIndex

@@ -439,12 +439,15 @@ Partial Class ComPorts
                         End If
                     End If
                     ' This runs after every accepted Z,S reply. The check box is ticked only for a
-                    ' disabled ("D") status, and AZ_Hold copies the status.
-                    If allPiDevices(My.Forms.MainForm.CurDevInd).AutoZeroStatus = "D" Then
+                    ' disabled ("D") status, and AZ_Hold copies the status. The check box sends z,d or
+                    ' z,e when it changes, so it is set only while the Diagnostic form is loaded.
+                    If My.Forms.Diagnostic.FormCompLoaded Then
+                        If allPiDevices(My.Forms.MainForm.CurDevInd).AutoZeroStatus = "D" Then
 
-                        My.Forms.Diagnostic.CheckBox1.Checked = True
-                    Else
-                        My.Forms.Diagnostic.CheckBox1.Checked = False
+                            My.Forms.Diagnostic.CheckBox1.Checked = True
+                        Else
+                            My.Forms.Diagnostic.CheckBox1.Checked = False
+                        End If
                     End If
                     My.Forms.Diagnostic.AZ_Hold = allPiDevices(My.Forms.MainForm.CurDevInd).AutoZeroStatus
                 Else

@@ -333,7 +333,7 @@ Class Dev
                     Case "e" : AzMode = "E" : Return "ZE"
                     Case "d" : AzMode = "D" : Return "ZD"
                     Case "n" : AzRun = True : AzT0 = Now() : Return "ZN"
-                    Case "w" : Return "ZW"
+                    Case "w" : AzRun = True : AzT0 = Now() : Return "ZW"     ' zero now
                     Case "v" : Return "ZV," & ZeroVal
                     Case "s"
                         If AzRun Then
