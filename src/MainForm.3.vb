@@ -451,7 +451,7 @@ Partial Public Class MainForm
         If RunAllPIupdateActive Then
             If AllDevSynchronized Then
                 Try
-                    outStr = "No Responce from Slave Device: " & CurDevInd.ToString & "  Address: " & strCurrentAddress
+                    outStr = "No Responce from Slave Device: " & (CurDevInd + 1).ToString & "  Address: " & strCurrentAddress
                     ComPorts.allPiDevices(CurDevInd).AllPIErrorCounter += 1     'Increment Device No. ResponceTimeOuts
                     DisplayStatus(outStr, Color.Red)
                     ' A device that times out the first or second time is passed over for the next

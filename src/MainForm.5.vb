@@ -620,7 +620,7 @@ Partial Public Class MainForm
 
     End Function
 
-    Private Sub cmdResetDER_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdResetDER_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdResetDER.Click
 
         SendComandToTxQueue("de,r")
 
@@ -848,7 +848,7 @@ Partial Public Class MainForm
         SyncCurrent()
     End Sub
 
-    Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton4.Click
         RunStopPIUpdateCurrent()
     End Sub
 

@@ -232,7 +232,7 @@ Partial Public Class MainForm
                                     If indw > 0 Then
                                         tmpstrH = tmpstrH & vbTab
                                     End If
-                                    tmpstrH = tmpstrH & "Device# " & AllPIDevIndexes(indw).ToString & "  " & myDeviceName(AllPIDevIndexes(indw))
+                                    tmpstrH = tmpstrH & "Device# " & (AllPIDevIndexes(indw) + 1).ToString & "  " & myDeviceName(AllPIDevIndexes(indw))
                                     ' The tab padding depends on how many columns are recorded, so
                                     ' that the header lines up with the data rows written in
                                     ' tmrAllPIRecord_Tick.

@@ -271,7 +271,7 @@ Class Dev
                             TLimit = D(a(2)) : TAction = If(a(3).ToUpper() = "C", "C", "N")
                             Return "TPT" & N(TLimit) & TAction
                         End If
-                        TLimit = -1 : Return "TPN"
+                        TLimit = -1 : TRun = False : Return "TPN"   ' no preset: stop counting
                 End Select
                 Return "?"
             Case "g"
