@@ -555,14 +555,14 @@ Public Class AnalogOutCalDialog
             Else
                 btnStartCal1.Enabled = True
                 AnalogInterfaceIn = "M"
-                Label6.Text = "Reading [mA]"
+                Label3.Text = "Reading [mA]"
                 GroupBox1.Text = "4-20 mA Input Test"
                 Label10.Text = "Test Value [" & ComPorts.allGiDevices(MainForm.CurDevInd).VolFlowUnits & "]"
             End If
             If RadioButton1.Checked Then
                 Button2.Enabled = True
                 AnalogInterfaceOut = "V"
-                Label3.Text = "Reading [Vdc]"
+                Label6.Text = "Reading [Vdc]"
                 GroupBox2.Text = "0-5Vdc Output Test"
                 Label13.Text = "Test Value [Vdc]:"
             Else

@@ -128,13 +128,16 @@ Partial Public Class ComPorts
 
                     Diagnostic.RefModeHold = allGiDevices(MainForm.CurDevInd).SetRefMode
 
-                    ' Any stored mode other than A selects RadioButton5.
-                    If Diagnostic.RefModeHold = "A" Then
-                        Diagnostic.RadioButton4.Checked = True
-                        Diagnostic.RadioButton5.Checked = False
-                    Else
-                        Diagnostic.RadioButton4.Checked = False
-                        Diagnostic.RadioButton5.Checked = True
+                    ' Any stored mode other than A selects RadioButton5. The buttons send m,a or m,d
+                    ' when they change, so they are set only while the Diagnostic form is loaded.
+                    If Diagnostic.FormCompLoaded Then
+                        If Diagnostic.RefModeHold = "A" Then
+                            Diagnostic.RadioButton4.Checked = True
+                            Diagnostic.RadioButton5.Checked = False
+                        Else
+                            Diagnostic.RadioButton4.Checked = False
+                            Diagnostic.RadioButton5.Checked = True
+                        End If
                     End If
 
                     ' Any MD or MA reply while a new-address check is pending counts as success.

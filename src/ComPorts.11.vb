@@ -260,11 +260,14 @@ Partial Public Class ComPorts
                 Diagnostic.ValveModeHold = allGiDevices(MainForm.CurDevInd).ValveMode
 
                 ' Mapping: C checks Diagnostic 1 and MainForm 3, A checks 2 and 4, and any other
-                ' value, including O, checks 3 and 5.
+                ' value, including O, checks 3 and 5. Diagnostic's buttons send v,c, v,a or v,o when
+                ' they change, so they are set only while the Diagnostic form is loaded.
                 If (allGiDevices(MainForm.CurDevInd).ValveMode = "C") Then
-                    Diagnostic.RadioButton1.Checked = True
-                    Diagnostic.RadioButton2.Checked = False
-                    Diagnostic.RadioButton3.Checked = False
+                    If Diagnostic.FormCompLoaded Then
+                        Diagnostic.RadioButton1.Checked = True
+                        Diagnostic.RadioButton2.Checked = False
+                        Diagnostic.RadioButton3.Checked = False
+                    End If
 
                     MainForm.RadioButton3.Checked = True
                     MainForm.RadioButton4.Checked = False
@@ -273,9 +276,11 @@ Partial Public Class ComPorts
                 Else
 
                     If (allGiDevices(MainForm.CurDevInd).ValveMode = "A") Then
-                        Diagnostic.RadioButton1.Checked = False
-                        Diagnostic.RadioButton2.Checked = True
-                        Diagnostic.RadioButton3.Checked = False
+                        If Diagnostic.FormCompLoaded Then
+                            Diagnostic.RadioButton1.Checked = False
+                            Diagnostic.RadioButton2.Checked = True
+                            Diagnostic.RadioButton3.Checked = False
+                        End If
 
                         MainForm.RadioButton3.Checked = False
                         MainForm.RadioButton4.Checked = True
@@ -283,9 +288,11 @@ Partial Public Class ComPorts
 
                     Else
 
-                        Diagnostic.RadioButton1.Checked = False
-                        Diagnostic.RadioButton2.Checked = False
-                        Diagnostic.RadioButton3.Checked = True
+                        If Diagnostic.FormCompLoaded Then
+                            Diagnostic.RadioButton1.Checked = False
+                            Diagnostic.RadioButton2.Checked = False
+                            Diagnostic.RadioButton3.Checked = True
+                        End If
 
                         MainForm.RadioButton3.Checked = False
                         MainForm.RadioButton4.Checked = False

@@ -23,7 +23,12 @@ Public Class Diagnostic
     ''' Counts the checked read boxes 0 to 10 and picks the poll interval from that count: fewer
     ''' than 5 gives 1 s, fewer than 10 gives 2 s, otherwise 3 s.
     ''' </summary>
-    Private Sub Diagnostic_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub New()
+        InitializeComponent()
+        InitializeUserControls()
+    End Sub
+
+    Private Sub Diagnostic_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ComNum = 0
         For i As Byte = 0 To 10
@@ -53,13 +58,25 @@ Public Class Diagnostic
 
         ' Write fields stay locked until CheckBox3 disables the device DAC update.
         GroupBox2.Enabled = False
-
+        FormCompLoaded = True
 
     End Sub
 
+    ''' <summary>
+    ''' Row i: the command Timer1 sends for it, its last reply and the box that adds it to the poll.
+    ''' Row 10 has no command, so its box stays hidden.
+    ''' </summary>
     Private Sub InitializeUserControls()
-
-
+        Dim names() As String = {"f", "read,1", "read,2", "z,s", "read,4", "read,5", "read,6", "read,7", "read,8", "mr,58", ""}
+        For i As Integer = 0 To 10
+            labels(i) = New Label With {.Text = names(i), .AutoSize = True}
+            lblDescr(i) = New Label With {.AutoSize = True}
+            chkMask(i) = New CheckBox With {.AutoSize = True, .Visible = (i < 10)}
+            AddHandler chkMask(i).Click, AddressOf CheckBox_Click
+            TableLayoutPanel1.Controls.Add(labels(i), 0, i)
+            TableLayoutPanel1.Controls.Add(lblDescr(i), 1, i)
+            TableLayoutPanel1.Controls.Add(chkMask(i), 2, i)
+        Next
     End Sub
 
     ''' <summary>
@@ -78,6 +95,7 @@ Public Class Diagnostic
         ComPorts.SendComandToTxQueue("v," & ValveModeHold)
         ComPorts.SendComandToTxQueue("u," & EU_Hold)
         ComPorts.SendComandToTxQueue("z," & AZ_Hold)
+        FormCompLoaded = False
         ' Hidden rather than closed, so the same instance and its hold values remain for the next
         ' showing.
         Me.Hide()

@@ -399,6 +399,39 @@ Partial Public Class MainForm
 
     End Sub
 
+    Private Sub LinearizerCalibrationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LinearizerCalibrationToolStripMenuItem.Click
+        Dim mystyle1 As MsgBoxStyle = MsgBoxStyle.OkCancel + MsgBoxStyle.Information + MsgBoxStyle.DefaultButton2
+        Dim Msg1 As String = "WARNING: Proceeding with this may cause loosing of the device original Linearizer Calibration Parameters!" & Chr(13) & Chr(10) & _
+        "Do You Want to perform Linearizer Calibration?"
+        If MsgBox(Msg1, mystyle1, "Click [OK] to Proceed, [Cancel] to Quit") = MsgBoxResult.Ok Then
+            If UserPort1.PortOpen = False Then
+                UserPort1.PortOpen = UserPort1.OpenComPort()
+                UserPort1.ReadyToTransmit = True
+                AccessForm("DisplayCurrentSettings", "", Color.Black)
+                AccessForm("DisplayStatus", "", Color.Black)
+            End If
+            ' LTCalibration's Load reads the table from the EEPROM.
+            LTCalibration.ShowDialog()
+        End If
+    End Sub
+
+    Private Sub DiagnosticToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DiagnosticToolStripMenuItem.Click
+        If UserPort1.PortOpen = False Then
+            UserPort1.PortOpen = UserPort1.OpenComPort()
+            UserPort1.ReadyToTransmit = True
+            AccessForm("DisplayCurrentSettings", "", Color.Black)
+            AccessForm("DisplayStatus", "", Color.Black)
+        End If
+        ' Diagnostic's Cancel restores these. The m,s, v,s and z,s replies set the mode holds and
+        ' the form's mode buttons; the set point box is in %F.S.
+        Diagnostic.EU_Hold = allGiDevices(CurDevInd).VolFlowUnits
+        SendComandToTxQueue("m,s")
+        SendComandToTxQueue("v,s")
+        SendComandToTxQueue("z,s")
+        SendComandToTxQueue("u,%")
+        Diagnostic.ShowDialog()
+    End Sub
+
     Private Sub ExportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToolStripMenuItem.Click
         ExportConfigFile()
     End Sub

@@ -743,12 +743,15 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub ValveTableLinearizer()
+        Dim bText As String = "WARNING: Proceeding with this may cause loosing of the device original Valve Linearizer Table!" & Chr(13) & Chr(10) &
+                "Do You Want to perform Valve Table Linearization?"
         If UserPort1.PortOpen = False Then
             UserPort1.PortOpen = UserPort1.OpenComPort()
             UserPort1.ReadyToTransmit = True
             AccessForm("DisplayCurrentSettings", "", Color.Black)
             AccessForm("DisplayStatus", "", Color.Black)
         End If
-        VTL_Form.ShowDialog()
+        ' VTL_Form's Load, which runs at every showing, reads the table from the EEPROM.
+        If MsgBox(bText, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, "Click [OK] to Proceed, [Cancel] to Quit") = MsgBoxResult.Ok Then VTL_Form.ShowDialog()
     End Sub
 End Class

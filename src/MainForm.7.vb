@@ -80,30 +80,33 @@ Partial Public Class MainForm
 
 
     Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
-        ' This handler runs on both check and uncheck, so it always sends either "m,a" or "m,d".
+        ' This handler runs on both check and uncheck, so it sends either "m,a" or "m,d", unless
+        ' the device is in that mode already: a reply stores the mode before it sets the button,
+        ' so the reply is not echoed back to the device.
         If RadioButton1.Checked = True Then
-            ComPorts.SendComandToTxQueue("m,a")
-        Else
+            If ComPorts.allGiDevices(CurDevInd).SetRefMode <> "A" Then ComPorts.SendComandToTxQueue("m,a")
+        ElseIf ComPorts.allGiDevices(CurDevInd).SetRefMode <> "D" Then
             ComPorts.SendComandToTxQueue("m,d")
         End If
     End Sub
 
     Private Sub RadioButton3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton3.CheckedChanged
         ' Sends only on check. The uncheck event raised when switching between buttons therefore
-        ' queues nothing.
-        If RadioButton3.Checked = True Then
+        ' queues nothing. A valve reply stores the mode before it checks the button, so the
+        ' reply is not echoed back to the device.
+        If RadioButton3.Checked = True And ComPorts.allGiDevices(CurDevInd).ValveMode <> "C" Then
             ComPorts.SendComandToTxQueue("v,c")
         End If
     End Sub
 
     Private Sub RadioButton4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton4.CheckedChanged
-        If RadioButton4.Checked = True Then
+        If RadioButton4.Checked = True And ComPorts.allGiDevices(CurDevInd).ValveMode <> "A" Then
             ComPorts.SendComandToTxQueue("v,a")
         End If
     End Sub
 
     Private Sub RadioButton5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton5.CheckedChanged
-        If RadioButton5.Checked = True Then
+        If RadioButton5.Checked = True And ComPorts.allGiDevices(CurDevInd).ValveMode <> "O" Then
             ComPorts.SendComandToTxQueue("v,o")
         End If
     End Sub

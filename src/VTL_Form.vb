@@ -16,6 +16,20 @@ Public Class VTL_Form
     Friend EE_Index As Integer
     Friend Arr_Ind As Integer
 
+    Public Sub New()
+        InitializeComponent()
+        ' Row i: its %F.S. point, the Lin. Counts box and its EE address 58 - 2*i.
+        For i = 0 To 9
+            lblPFS(i) = New Label With {.Text = CStr((9 - i) * 10), .AutoSize = True}
+            txtFreqVal(i) = New TextBox With {.Width = 80}
+            labels(i) = New Label With {.Text = CStr(58 - 2 * i), .AutoSize = True}
+            AddHandler txtFreqVal(i).KeyPress, AddressOf FreqTextBox_KeyPress
+            TableLayoutPanel1.Controls.Add(lblPFS(i), 0, i)
+            TableLayoutPanel1.Controls.Add(txtFreqVal(i), 1, i)
+            TableLayoutPanel1.Controls.Add(labels(i), 2, i)
+        Next
+    End Sub
+
     ''' <summary>
     ''' Reads the ten table entries at EE addresses 58 down to 40 in steps of 2, so row i maps to
     ''' address 58 - 2*i (row 0 is 58, row 9 is 40). Timer1 then fires once after 1 s to finish the
@@ -176,8 +190,8 @@ Public Class VTL_Form
             SendComandToTxQueue("v," & ValveModeHold) ' Valve check  (normal: C,M,B,0,1) set from Value Polling command (6)
         End If
         SendComandToTxQueue("mw,1000,0")
-        ' Hide keeps this instance alive. Load, which reads the table, runs only the first time
-        ' the form is shown.
+        ' Hide keeps this instance alive. Load, which reads the table, runs again at the next
+        ' showing.
         Me.Hide()
     End Sub
 

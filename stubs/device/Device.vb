@@ -13,6 +13,8 @@
 ' Address change: "mw,1001,<newaddr>" (register 1001, not used anywhere in src) is answered
 ' "MW,1001,<newaddr>" from the old address, then the device answers only at <newaddr>.
 ' "mw,1000,1" / "mw,1000,0" switch maintenance mode (valve DAC driven by "write,2,<dac>").
+' "mw,1002,<counts>" (not used in src) stands for a signal applied at the analog input: read,1
+' then answers "AIN:<counts>", as for the analog input calibration; "mw,1002,-1" removes it.
 Option Strict Off
 Imports System.Globalization
 Imports System.IO
@@ -112,7 +114,7 @@ Class Dev
         Regs(1) = "SIM" & (104700 + i * 11).ToString() : Regs(2) = "BTM-100-SIM"
         Regs(3) = "8.02" : Regs(6) = "0" : Regs(8) = "3950" : Regs(9) = "12" : Regs(10) = "3960"
         Regs(11) = "790" : Regs(12) = "4000" : Regs(13) = "4000" : Regs(26) = "1.0" : Regs(27) = "60"
-        For r = 0 To 9 : Regs(58 - 2 * r) = (900 + r * 350).ToString() : Next
+        For r = 0 To 9 : Regs(58 - 2 * r) = If(r = 9, 0, 3600 - r * 350).ToString() : Next   ' falling to 0, as VTL_Form uploads
         Regs(100) = GasNames(GasNum) : Regs(101) = N(100.0 * (i + 1)) : Regs(104) = N(GasDens(GasNum))
         Regs(105) = "Nitrogen" : Regs(108) = "2024-03-15" : Regs(109) = "2025-03-15"
         Regs(110) = "0.35" : Regs(111) = "0.015" : Regs(112) = "0.5"
@@ -375,7 +377,8 @@ Class Dev
     Function ReadValue(which As Integer) As String
         Dim fq = FlowPct(), t = LastT
         Select Case which
-            Case 1 : Return "AIN:" & CInt(If(Manual, Dac(1) * 0.985 + 14, If(RefMode = "A", 40 + 2 * Math.Sin(t / 20), SpPct) * 40))
+            Case 1 : If Regs.ContainsKey(1002) AndAlso D(Regs(1002)) >= 0 Then Return "AIN:" & Regs(1002)
+                Return "AIN:" & CInt(If(Manual, Dac(1) * 0.985 + 14, If(RefMode = "A", 40 + 2 * Math.Sin(t / 20), SpPct) * 40))
             Case 2 : Return "ZERO:" & ZeroVal
             Case 3 : Return "AOUT:" & CInt(If(Manual, Dac(1), fq * 40))
             Case 4 : Return "VDAC:" & CInt(If(Manual And ValveDacSet, Dac(2), Math.Min(4095, If(Valve = "O", 4095, If(Valve = "C", 0, 800 + Q * 30)))))
