@@ -7,17 +7,25 @@ Module Harness
 
     Friend ReadOnly DevicePort As String = If(Environment.GetEnvironmentVariable("BELRATRA_PORT"), "/dev/ttyUSB0")
 
-    ' The running program: started once, on the stand-in device's port, in RS-232 mode.
+    ' The application framework object the program started with.
+    Friend App As BelraTra.My.MyApplication
+
+    ' The running program: started once as the application framework starts it (Startup, then
+    ' the main form from OnCreateMainForm, shown), on the stand-in device's port, in RS-232 mode.
     Friend Function Program() As MainForm
-        Dim form As MainForm = BelraTra.My.MyProject.Forms.MainForm
-        If Not form.Visible Then
+        If App Is Nothing Then
             BelraTra.My.MySettings.Default.ComPort = DevicePort
             BelraTra.My.MySettings.Default.InterfaceType = False
             BelraTra.My.MySettings.Default.OpenComPortOnStartup = False
-            form.Show()
+            App = New BelraTra.My.MyApplication
+            Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim noArgs As New ObjectModel.ReadOnlyCollection(Of String)(New String() {})
+            GetType(BelraTra.My.MyApplication).GetMethod("OnStartup", flags).Invoke(App, New Object() {New ApplicationServices.StartupEventArgs(noArgs)})
+            GetType(BelraTra.My.MyApplication).GetMethod("OnCreateMainForm", flags).Invoke(App, Nothing)
+            BelraTra.My.MyProject.Forms.MainForm.Show()
             Pump(200)
         End If
-        Return form
+        Return BelraTra.My.MyProject.Forms.MainForm
     End Function
 
     ' Runs the message loop for a while.

@@ -34,6 +34,8 @@ Public Class PortTests
                                              d.btnCancel.PerformClick()
                                          End Sub)
         form.mnuProperties_PortSettings1.PerformClick()
+        ' The dialog ends with Hide; the main window takes input again.
+        Assert.True(WaitFor(Function() form.Enabled))
         Assert.Equal(before, form.tmrRxTimeOut.Interval)
         Assert.Equal(before.ToString, form.MyPortSettingsDialog.txtRxTimeOut.Text)
     End Sub

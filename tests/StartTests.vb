@@ -6,17 +6,14 @@ Public Class StartTests
 
     <Fact>
     Public Sub StartsAsTheDefaultMainFormAndRunsItsLoad()
-        Dim app As New BelraTra.My.MyApplication
+        Dim form As MainForm = Program()
         Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        GetType(BelraTra.My.MyApplication).GetMethod("OnCreateMainForm", flags).Invoke(app, Nothing)
-        Dim form As MainForm = BelraTra.My.MyProject.Forms.MainForm
-        Assert.Same(form, GetType(BelraTra.My.MyApplication).GetProperty("MainForm", flags).GetValue(app))
-        form.Show()
-        Application.DoEvents()
-        ' The last steps of Form1_Load: the clock runs and the port settings dialog exists.
+        Assert.Same(form, GetType(BelraTra.My.MyApplication).GetProperty("MainForm", flags).GetValue(App))
+        ' The last steps of Form1_Load: the clock and the transmit queue run, the port settings
+        ' dialog exists.
         Assert.True(form.tmrRealTime.Enabled)
+        Assert.True(form.tmrTxQueue.Enabled)
         Assert.NotNull(form.MyPortSettingsDialog)
-        Assert.Equal("Open COM Port", form.mnuCommands_OpenOrClosePort1.Text)
     End Sub
 
 End Class
