@@ -41,19 +41,6 @@ Public Class CurrentDeviceTests
         Assert.True(WaitFor(Function() label.Text = shown AndAlso Idle()), label.Text)
     End Sub
 
-    ' Answers the next file dialog with the path. Mono shows a FileDialog as its internal
-    ' CommonDialog+DialogForm, whose owner holds the file name box and the Save button.
-    Private Shared Sub SaveAs(ByVal path As String)
-        If File.Exists(path) Then File.Delete(path)
-        Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
-        WhenShown(Function(f) f.GetType().Name = "DialogForm",
-                  Sub(f)
-                      Dim dialog = f.GetType().GetField("owner", flags).GetValue(f)
-                      DirectCast(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = path
-                      DirectCast(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button).PerformClick()
-                  End Sub)
-    End Sub
-
     <Fact>
     Public Sub SynchroniseCurrentFillsTheDeviceDataAndTheStatusBar()
         Dim form = Program()
@@ -132,7 +119,8 @@ Public Class CurrentDeviceTests
     Public Sub AnAlarmTheFlowCrossesIsShownAndWrittenToTheAlarmLog()
         Dim form = Program()
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "cdt_alarm.dal")
-        SaveAs(path)
+        If File.Exists(path) Then File.Delete(path)
+        AnswerFileDialog(path)
         form.mnuFile_Read.PerformClick()
         Assert.True(form.AlarmLogFileOpened)
         Assert.Equal("Close Alarm Log File", form.mnuFile_Read.Text)
@@ -202,7 +190,8 @@ Public Class CurrentDeviceTests
         Dim mask As Integer = form.MyPortSettingsDialog.GetPIlogMask()
         Assert.True(form.MyPortSettingsDialog.CheckBox1.Checked)
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "cdt_pi.dpi")
-        SaveAs(path)
+        If File.Exists(path) Then File.Delete(path)
+        AnswerFileDialog(path)
         form.OpenToolStripButton.PerformClick()
         Try
             Assert.True(form.PILogFileOpened)

@@ -96,4 +96,17 @@ Module Harness
         Assert.True(form.UserPort1.SelectedPort.IsOpen)
     End Sub
 
+    ' Answers the next Save/Open file dialog as a user who types the path into the file name box
+    ' and presses Save/Open. Mono shows a FileDialog as its own DialogForm, whose owner is the
+    ' FileDialog that holds the box and the button.
+    Friend Sub AnswerFileDialog(ByVal path As String)
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        WhenShown(Function(f) f.GetType().Name = "DialogForm",
+                  Sub(f)
+                      Dim dialog = f.GetType().GetField("owner", flags).GetValue(f)
+                      DirectCast(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = path
+                      DirectCast(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button).PerformClick()
+                  End Sub)
+    End Sub
+
 End Module

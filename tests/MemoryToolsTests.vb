@@ -4,18 +4,6 @@ Imports System.Text.RegularExpressions
 ' configuration file export/import, against the stand-in device.
 Public Class MemoryToolsTests
 
-    ' Answers the next Save/Open file dialog (Mono's own dialog form) as a user who types the path
-    ' into the file name box and presses Save/Open.
-    Private Shared Sub AnswerFileDialog(ByVal path As String)
-        WhenShown(Function(f) f.GetType().Name = "DialogForm",
-                  Sub(f)
-                      Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-                      Dim dialog = f.GetType().GetField("owner", flags).GetValue(f)
-                      DirectCast(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = path
-                      DirectCast(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button).PerformClick()
-                  End Sub)
-    End Sub
-
     ' Sends a register read as the program does and returns the device's reply (MainForm.lblRs).
     Private Shared Function ReadRegister(ByVal register As Integer) As String
         Assert.True(Idle())

@@ -4,18 +4,6 @@ Imports System.Reflection
 ' Log and Help > About / View Help, against the stand-in device.
 Public Class ProgramAndViewerTests
 
-    ' Answers the next Open dialog as a user does: the path typed into the file name box, then
-    ' Open. Mono shows its own file dialog form, whose owner is the OpenFileDialog.
-    Private Shared Sub AnswerFileDialog(ByVal path As String)
-        Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
-        WhenShown(Function(f) f.GetType().Name = "DialogForm",
-                  Sub(f)
-                      Dim owner = f.GetType().GetField("owner", flags).GetValue(f)
-                      DirectCast(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(owner), ComboBox).Text = path
-                      DirectCast(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(owner), Button).PerformClick()
-                  End Sub)
-    End Sub
-
     Private Shared Function WriteFile(ByVal name As String, ByVal text As String) As String
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "belratra-" & Environment.GetEnvironmentVariable("USER") & "-" & name)
         IO.File.WriteAllText(path, text)
