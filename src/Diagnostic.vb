@@ -19,15 +19,15 @@ Public Class Diagnostic
     Public EU_Hold As String = "%"
     Public AZ_Hold As String = "N"
 
-    ''' <summary>
-    ''' Counts the checked read boxes 0 to 10 and picks the poll interval from that count: fewer
-    ''' than 5 gives 1 s, fewer than 10 gives 2 s, otherwise 3 s.
-    ''' </summary>
     Public Sub New()
         InitializeComponent()
         InitializeUserControls()
     End Sub
 
+    ''' <summary>
+    ''' Counts the checked read boxes 0 to 10 and picks the poll interval from that count: fewer
+    ''' than 5 gives 1 s, fewer than 10 gives 2 s, otherwise 3 s.
+    ''' </summary>
     Private Sub Diagnostic_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ComNum = 0
