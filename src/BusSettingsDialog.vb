@@ -70,6 +70,43 @@ Public Class BusSettingsDialog
         End With
     End Sub
 
+    ' Each time the dialog shows, the grid is refilled from the saved bus, each row carrying its
+    ' device record.
+    Private Sub BusSettingsDialog_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+        If Not Visible Then Exit Sub
+        dgvBus.Rows.Clear()
+        For i As Integer = 0 To My.Settings.RS485Bus.Count - 1
+            Dim f() As String = My.Settings.RS485Bus(i).Split(","c)
+            dgvBus.Rows.Add(f(0), f(1), f(2), f(3) <> "0", If(i < My.Settings.AppdbData.Count, My.Settings.AppdbData(i), DefaultRecord))
+        Next
+    End Sub
+
+    ' Saves the rows renumbered 1..n (a comma would split an entry), then refreshes the main
+    ' window's device list and totals.
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        My.Settings.RS485Bus.Clear()
+        My.Settings.AppdbData.Clear()
+        For Each row As DataGridViewRow In dgvBus.Rows
+            If row.IsNewRow Then Continue For
+            My.Settings.RS485Bus.Add(My.Settings.RS485Bus.Count + 1 & "," & Replace(row.Cells(1).Value & "", ",", "") & "," &
+                Replace(row.Cells(2).Value & "", ",", "") & "," & If(row.Cells(3).Value, "1", "0"))
+            My.Settings.AppdbData.Add(If(row.Cells(4).Value, DefaultRecord))
+        Next
+        My.Settings.Save()
+        MainForm.RS485BusTable = GetBusTable()
+        ActiveDeviceNumber = MainForm.RS485BusTable.Select("Active <> '0'").Length
+        My.Settings.SavedDevInd = Math.Min(My.Settings.SavedDevInd, Math.Max(My.Settings.RS485Bus.Count - 1, 0))
+        MainForm.ToolStripComboBox1.Items.Clear()
+        MainForm.ToolStripStatusLabel8.Text = "Total Devices: " & My.Settings.RS485Bus.Count & "/" & ActiveDeviceNumber
+        MainForm.DisplayDeviceAddresses()
+        MainForm.ToolStripStatusLabel7.Text = "Current Device: " & MainForm.ToolStripComboBox1.SelectedIndex + 1
+        Hide()
+    End Sub
+
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        Hide()
+    End Sub
+
     Private Shared Function Num(ByVal value As Double) As String
         Return value.ToString("0.0###", CultureInfo.InvariantCulture)
     End Function

@@ -183,6 +183,58 @@ Partial Public Class MainForm
     End Sub
 
 
+    ' Commands > Global Commands: the command goes to every active device on the bus, one device
+    ' a tick, once the previous one has answered or timed out, because the address is taken when
+    ' a command is transmitted (as SyncAllActiveDev and tmrSincAll do).
+    Private WithEvents tmrGlobalCommand As New System.Windows.Forms.Timer With {.Interval = 100}
+    Private GlobalCommand As String
+    Private GlobalDevInd As Integer
+
+    Private Sub GlobalCommands_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnalogToolStripMenuItem.Click, DigitalToolStripMenuItem.Click, CloseToolStripMenuItem.Click, AutoToolStripMenuItem.Click, OpenToolStripMenuItem.Click, SetPointToolStripMenuItem.Click
+        Select Case True
+            Case sender Is AnalogToolStripMenuItem : GlobalCommand = "m,a"
+            Case sender Is DigitalToolStripMenuItem : GlobalCommand = "m,d"
+            Case sender Is CloseToolStripMenuItem : GlobalCommand = "v,c"
+            Case sender Is AutoToolStripMenuItem : GlobalCommand = "v,a"
+            Case sender Is OpenToolStripMenuItem : GlobalCommand = "v,o"
+            Case Else
+                Dim value As String = InputBox("Set Point for all active devices:", "Global Set Point")
+                If value = "" Then Exit Sub
+                If Not IsNumeric(value) Then
+                    MessageBox.Show("Set Point [" & value & "] is not a number.")
+                    Exit Sub
+                End If
+                GlobalCommand = "s," & value
+        End Select
+        If UserPort1.PortOpen = False Then
+            UserPort1.PortOpen = UserPort1.OpenComPort
+            UserPort1.ReadyToTransmit = True
+            AccessForm("DisplayCurrentSettings", "", Color.Black)
+            AccessForm("DisplayStatus", "", Color.Black)
+        End If
+        MenuStrip1.Enabled = False
+        ToolStrip1.Enabled = False
+        GlobalDevInd = -1
+        tmrGlobalCommand.Start()
+    End Sub
+
+    Private Sub tmrGlobalCommand_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrGlobalCommand.Tick
+        If TxQueueTailIndex > 0 Or Not UserPort1.ReadyToTransmit Then Exit Sub
+        Do
+            GlobalDevInd += 1
+        Loop While GlobalDevInd < 64 AndAlso Not allGiDevices(GlobalDevInd).PresentOnBus
+        ' The reply handlers store the answer under CurDevInd; CurDevIndexTmp is the selected device.
+        CurDevInd = If(GlobalDevInd < 64, GlobalDevInd, CurDevIndexTmp)
+        strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+        If GlobalDevInd < 64 Then
+            SendComandToTxQueue(GlobalCommand)
+        Else
+            tmrGlobalCommand.Stop()
+            MenuStrip1.Enabled = True
+            ToolStrip1.Enabled = True
+        End If
+    End Sub
+
     ''' <summary>
     ''' Delegates are delivering a function call from a secondary thread to the main thread. This is needed because we may want
     ''' to update controls or perform other kinds of operations that may only execute in the main thread. See:

@@ -92,7 +92,8 @@ Public Class CalibrationTests
         WhenShown(Of AnalogOutCalDialog)(Sub(dlg)
                                              WaitFor(Function() dlg.btnStartCal1.Enabled AndAlso Idle())
                                              dlg.TabControl1.SelectedIndex = 0
-                                             ' 5.0 Vdc "applied", but the stand-in reads its set point signal (about 1600).
+                                             ' 5.0 Vdc "applied", but the stand-in's input reads only 1600 counts.
+                                             Apply(1600)
                                              AnswerBoxes(Ok, Ok)
                                              dlg.btnStartCal1.PerformClick()
                                              WaitFor(Function() dlg.btnStartCal1.Enabled, 30000)
@@ -100,6 +101,7 @@ Public Class CalibrationTests
                                              dlg.Button1.PerformClick()
                                          End Sub)
         form.AnalogOutCalibrationToolStripMenuItem.PerformClick()
+        Apply(-1)
         Assert.True(Val(shown(0)) > 0 AndAlso Val(shown(0)) < 3000, shown(0))
         Assert.Equal("", shown(1))
         Assert.Equal(before, Device("mr,8"))

@@ -76,7 +76,22 @@ Module Harness
 
     ' Answers the next message box (MsgBox / MessageBox.Show) with the given result.
     Friend Sub AnswerMessageBox(ByVal result As DialogResult)
-        WhenShown(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.DialogResult = result)
+        WhenShown(Function(f) f.GetType().Name = "MessageBoxForm",
+                  Sub(f)
+                      ' A result set before Mono's dialog loop starts is lost, so it is set
+                      ' again until the box is gone.
+                      Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
+                      AddHandler timer.Tick, Sub()
+                                                 If f.IsDisposed OrElse Not f.Visible Then
+                                                     timer.Stop()
+                                                     timer.Dispose()
+                                                 Else
+                                                     f.DialogResult = result
+                                                 End If
+                                             End Sub
+                      f.DialogResult = result
+                      timer.Start()
+                  End Sub)
     End Sub
 
     ' Types the text into a control as the keyboard does: one WM_CHAR message a character, so
