@@ -86,6 +86,8 @@ Public Class BusTests
                                                                End Sub)
                                form.RS485BusConfigurationToolStripMenuItem.PerformClick()
                                Assert.Equal(5, rows)       ' four devices and the row for a new one
+                               ' Kept for the next start: read back from the saved settings.
+                               Settings.Reload()
                                Assert.Equal({"1,12,Mix B,1", "2,13,Device #3,1", "3,14,Device #4,1", "4,15,Device #5,0"}, Settings.RS485Bus.Cast(Of String))
                                ' The records move with their rows.
                                Assert.Equal({"3" & DefaultRecord.Substring(1), DefaultRecord, DefaultRecord, DefaultRecord}, Settings.AppdbData.Cast(Of String))

@@ -16,7 +16,7 @@ Public Class CalibrationTests
                                            seen.Add(f)
                                            steps(seen.Count - 1)(f)
                                            If seen.Count = steps.Length Then timer.Stop()
-                                           f.DialogResult = DialogResult.OK
+                                           Answer(f, DialogResult.OK)
                                            Return
                                        End If
                                    Next
@@ -62,8 +62,7 @@ Public Class CalibrationTests
         Try
             AnswerBoxes(Ok)
             WhenShown(Of AnalogOutCalDialog)(Sub(dlg)
-                                                 WaitFor(Function() dlg.btnStartCal1.Enabled AndAlso Idle())
-                                             dlg.TabControl1.SelectedIndex = 0
+                                                 WaitFor(Function() dlg.ProgCurrentInd = 1 AndAlso Idle())
                                                  dlg.TabControl1.SelectedIndex = 0
                                                  Apply(3950)
                                                  ' 5.0 Vdc applied, then 0.0 Vdc, save, saved.
@@ -90,7 +89,7 @@ Public Class CalibrationTests
         Dim before As String = Device("mr,8")
         AnswerBoxes(Ok)
         WhenShown(Of AnalogOutCalDialog)(Sub(dlg)
-                                             WaitFor(Function() dlg.btnStartCal1.Enabled AndAlso Idle())
+                                             WaitFor(Function() dlg.ProgCurrentInd = 1 AndAlso Idle())
                                              dlg.TabControl1.SelectedIndex = 0
                                              ' 5.0 Vdc "applied", but the stand-in's input reads only 1600 counts.
                                              Apply(1600)
@@ -113,7 +112,7 @@ Public Class CalibrationTests
         Dim shown As String() = {}
         AnswerBoxes(Ok)
         WhenShown(Of AnalogOutCalDialog)(Sub(dlg)
-                                             WaitFor(Function() dlg.Button2.Enabled AndAlso Idle())
+                                             WaitFor(Function() dlg.ProgCurrentInd = 1 AndAlso Idle())
                                              dlg.RadioButton2.Checked = True
                                              dlg.TabControl1.SelectedIndex = 1
                                              ' meter connected, 20.0 mA at span, 4.0 mA at offset, save, saved.

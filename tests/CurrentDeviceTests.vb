@@ -278,7 +278,7 @@ Public Class CurrentDeviceTests
             ' At the limit the sync asks whether to go on; No abandons it.
             WhenShown(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f)
                                                                          asked = True
-                                                                         f.DialogResult = DialogResult.No
+                                                                         Answer(f, DialogResult.No)
                                                                      End Sub)
             Assert.True(WaitFor(Function() asked AndAlso Not form.SyncCurrentActive, 5000 * limit))
             Assert.Equal("EC:0", form.ToolStripStatusLabel5.Text)

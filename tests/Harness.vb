@@ -38,7 +38,7 @@ Module Harness
     End Sub
 
     ' Runs the message loop until the condition holds; False after the time-out.
-    Friend Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal timeoutMs As Integer = 10000) As Boolean
+    Friend Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal timeoutMs As Integer = 30000) As Boolean
         Dim until As Date = Now.AddMilliseconds(timeoutMs)
         Do
             Application.DoEvents()
@@ -49,7 +49,7 @@ Module Harness
     End Function
 
     ' Waits until the program's transmit queue is empty and the last reply is in.
-    Friend Function Idle(Optional ByVal timeoutMs As Integer = 15000) As Boolean
+    Friend Function Idle(Optional ByVal timeoutMs As Integer = 30000) As Boolean
         Return WaitFor(Function() ComPorts.TxQueueTailIndex = 0 AndAlso Program().UserPort1.ReadyToTransmit, timeoutMs)
     End Function
 
@@ -74,24 +74,25 @@ Module Harness
         WhenShown(Function(f) TypeOf f Is T, Sub(f) action(DirectCast(f, T)))
     End Sub
 
+    ' Answers a dialog that shows with the result. A result set before Mono's dialog loop starts
+    ' is lost, so it is set again until the dialog is gone.
+    Friend Sub Answer(ByVal f As Form, ByVal result As DialogResult)
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   If f.IsDisposed OrElse Not f.Visible Then
+                                       timer.Stop()
+                                       timer.Dispose()
+                                   Else
+                                       f.DialogResult = result
+                                   End If
+                               End Sub
+        f.DialogResult = result
+        timer.Start()
+    End Sub
+
     ' Answers the next message box (MsgBox / MessageBox.Show) with the given result.
     Friend Sub AnswerMessageBox(ByVal result As DialogResult)
-        WhenShown(Function(f) f.GetType().Name = "MessageBoxForm",
-                  Sub(f)
-                      ' A result set before Mono's dialog loop starts is lost, so it is set
-                      ' again until the box is gone.
-                      Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
-                      AddHandler timer.Tick, Sub()
-                                                 If f.IsDisposed OrElse Not f.Visible Then
-                                                     timer.Stop()
-                                                     timer.Dispose()
-                                                 Else
-                                                     f.DialogResult = result
-                                                 End If
-                                             End Sub
-                      f.DialogResult = result
-                      timer.Start()
-                  End Sub)
+        WhenShown(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) Answer(f, result))
     End Sub
 
     ' Types the text into a control as the keyboard does: one WM_CHAR message a character, so

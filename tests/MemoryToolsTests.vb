@@ -112,7 +112,7 @@ Public Class MemoryToolsTests
                                             WhenShown(Function(f) f.GetType().Name = "MessageBoxForm",
                                                       Sub(f)
                                                           refused = True
-                                                          f.DialogResult = DialogResult.OK
+                                                          Answer(f, DialogResult.OK)
                                                       End Sub)
                                             b.PerformClick()
                                             Assert.True(refused)
@@ -169,7 +169,7 @@ Public Class MemoryToolsTests
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "belratra-export-" & Guid.NewGuid().ToString("N") & ".epr")
         Try
             WhenShown(Of CF_Export)(Sub(d)
-                                        If Not WaitFor(Function() d.EE_Loaded, 60000) Then d.Button2.PerformClick() : Return
+                                        If Not WaitFor(Function() d.EE_Loaded AndAlso d.Button1.Enabled, 60000) Then d.Button2.PerformClick() : Return
                                         AnswerFileDialog(path)
                                         AnswerMessageBox(DialogResult.OK)
                                         d.Button1.PerformClick()
