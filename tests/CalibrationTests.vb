@@ -28,19 +28,6 @@ Public Class CalibrationTests
         Return Sub(f) f.Controls.OfType(Of TextBox).First().Text = text
     End Function
 
-    ' What the stand-in device answers to a command sent through the program's queue.
-    Private Shared Function Device(ByVal command As String) As String
-        Dim port = Program().UserPort1
-        If port.PortOpen = False Then
-            port.PortOpen = port.OpenComPort()
-            port.ReadyToTransmit = True
-        End If
-        Idle()
-        ComPorts.SendComandToTxQueue(command)
-        Assert.True(Idle(), Program().lblTr.Text & " | " & Program().lblRs.Text)
-        Return Program().lblRs.Text
-    End Function
-
     ' The stand-in's analog input: a signal in ADC counts applied at its terminals (-1: none).
     Private Shared Sub Apply(ByVal counts As Integer)
         ComPorts.SendComandToTxQueue("mw,1002," & counts)

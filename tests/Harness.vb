@@ -105,6 +105,19 @@ Module Harness
         Next
     End Sub
 
+    ' What the stand-in device answers to a command sent through the program's queue.
+    Friend Function Device(ByVal command As String) As String
+        Dim port = Program().UserPort1
+        If port.PortOpen = False Then
+            port.PortOpen = port.OpenComPort()
+            port.ReadyToTransmit = True
+        End If
+        Idle()
+        ComPorts.SendComandToTxQueue(command)
+        Assert.True(Idle(), Program().lblTr.Text & " | " & Program().lblRs.Text)
+        Return Program().lblRs.Text
+    End Function
+
     ' Opens the port the way every job does when it finds it closed.
     Friend Sub OpenPort()
         Dim form = Program()

@@ -6,15 +6,7 @@ Public Class MemoryToolsTests
 
     ' Sends a register read as the program does and returns the device's reply (MainForm.lblRs).
     Private Shared Function ReadRegister(ByVal register As Integer) As String
-        Return ReadReply("mr," & register)
-    End Function
-
-    ' The device's reply to a command sent through the program's queue.
-    Private Shared Function ReadReply(ByVal command As String) As String
-        Assert.True(Idle())
-        ComPorts.SendComandToTxQueue(command)
-        Assert.True(Idle())
-        Return Program().lblRs.Text
+        Return Device("mr," & register)
     End Function
 
     <Fact>
@@ -22,12 +14,8 @@ Public Class MemoryToolsTests
         Dim form = Program()
         Dim readings As New List(Of String)
         ' The valve is put on auto for Set Span to hold, and the mode found is restored at the end.
-        If form.UserPort1.PortOpen = False Then
-            form.UserPort1.PortOpen = form.UserPort1.OpenComPort()
-            form.UserPort1.ReadyToTransmit = True
-        End If
-        Dim found As String = ReadReply("v,s")
-        ReadReply("v,a")
+        Dim found As String = Device("v,s")
+        Device("v,a")
         AnswerMessageBox(DialogResult.OK)
         WhenShown(Of SetSpanForm)(Sub(d)
                                       Try
@@ -51,7 +39,7 @@ Public Class MemoryToolsTests
         ' Leaving sends mw,1000,0 and the valve mode held from the v,s reply (auto).
         Assert.Equal("0", ReadRegister(1000))
         Assert.Equal("A", ComPorts.allGiDevices(form.CurDevInd).ValveMode)
-        ReadReply("v," & found.Substring(1).ToLower())
+        Device("v," & found.Substring(1).ToLower())
     End Sub
 
     <Fact>
