@@ -180,6 +180,8 @@ Public Class BusTests
                                                                              f.Controls.OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
                                                                          End Sub)
                                form.ToolStripMenuItem1.PerformClick()
+                               ' The synchronisation sends each device its stored valve mode, so all three start closed.
+                               For i As Integer = 0 To 2 : allGiDevices(i).ValveMode = "C" : Next
                                Try
                                    form.RunPIUpdateAllToolStripMenuItem.PerformClick()
                                    Assert.True(WaitFor(Function() form.AllPIallRead, 40000))
