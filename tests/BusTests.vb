@@ -54,8 +54,7 @@ Public Class BusTests
         Program().mnuProperties_PortSettings1.PerformClick()
     End Sub
 
-    ' Answers every message box until disposed. (Under Mono an answer given before the box's
-    ' dialog loop runs is lost, so AnswerMessageBox's single answer is not enough here.)
+    ' Answers every message box that shows, however many, until disposed.
     Private Function AnswerBoxes(ByVal result As DialogResult) As Timer
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
