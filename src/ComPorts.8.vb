@@ -281,8 +281,9 @@ Friend Function Process_NG_Message(ByVal Reply As String) As Boolean
 
 End Function            '. 8/5/13
 ''' <summary>
-''' This parses a "DE:hex" alarm word and shows each of its low 14 bits on the AER panel. A missing
-''' colon, a wrong header or an empty field ends the function with False.
+''' This parses a "DE:hex" alarm word, stores it as the current device's DiagnosticEventReg and
+''' shows each of its low 14 bits on the AER panel. A missing colon, a wrong header or an empty
+''' field ends the function with False.
 ''' </summary>
 Friend Function Process_DE_Message(ByVal Reply As String) As Boolean
 
@@ -329,6 +330,7 @@ Friend Function Process_DE_Message(ByVal Reply As String) As Boolean
                     ' 13 set. Text that is not hex makes CInt throw InvalidCastException, and it
                     ' is not caught here.
                     Extracted_Val = CInt(Message)
+                    allPiDevices(MainForm.CurDevInd).DiagnosticEventReg = Arg
                     If Not GUI_Is_Busy Then
 
                         ' Only bits 0 to 13 are shown, so Ulabels needs at least 14 entries, and
@@ -382,6 +384,7 @@ Friend Function Process_DE_Message(ByVal Reply As String) As Boolean
                 If (Len(Arg) > 0) Then
                     Message = "&H" + Arg
                     Extracted_Val = CInt(Message)
+                    allPiDevices(MainForm.CurDevInd).DiagnosticEventReg = Arg
                     If Not GUI_Is_Busy Then
                         For PosVal = 0 To 13
                             Mask = 1 << PosVal

@@ -325,7 +325,10 @@ Partial Public Class ComPorts
                         SelectedPort.ReadTimeout = 5000
                         SelectedPort.WriteTimeout = 5000
 
-                        'Enable data and error events on the COM port
+                        'Enable data and error events on the COM port, once: a port that was closed
+                        'and is opened again still holds the handlers of its last open.
+                        RemoveHandler SelectedPort.DataReceived, SerialDataReceivedEventHandler1
+                        RemoveHandler SelectedPort.ErrorReceived, SerialErrorReceivedEventHandler1
                         AddHandler SelectedPort.DataReceived, SerialDataReceivedEventHandler1
                         AddHandler SelectedPort.ErrorReceived, SerialErrorReceivedEventHandler1
 
@@ -697,6 +700,8 @@ Partial Public Class ComPorts
                 Process_E_Message(myMessage)
             ElseIf (myCommand = "at") Then
                 Process_AT_Message(myMessage)
+            ElseIf (myCommand = "de") Then
+                Process_DE_Message(myMessage)
             Else
                 Exit Function
             End If

@@ -58,7 +58,7 @@ Partial Public Class MainForm
                     ' to colorTransmit so that later appended text defaults to the transmit
                     ' colour; keep this order.
                     rtbMonitor.SelectionColor = colorReceive
-                    rtbMonitor.AppendText(formText)
+                    rtbMonitor.AppendText(formText.Replace(vbCr, vbLf))
                     rtbMonitor.SelectionColor = colorTransmit
                     rtbMonitor.ScrollToCaret()
                     ' maximumTextBoxLength is 10000 characters, set in InitializeDisplayElements.

@@ -322,11 +322,12 @@ Partial Public Class MainForm
             ' wait for next time
             tmrPIRead.Start()
         Else
-            ' Each tick queues three commands and then builds the table from the values currently
+            ' Each tick queues four commands and then builds the table from the values currently
             ' held in allPiDevices.
             SendComandToTxQueue("f")
             SendComandToTxQueue("a,s")
             SendComandToTxQueue("t,r")
+            SendComandToTxQueue("de")
             PITable = GetPITable()
 
 

@@ -334,7 +334,7 @@ Partial Public Class MainForm
 
             '--- PLC ANALOG DEVICE NUMBER LABEL
             DeviceNum(k) = New Label
-            DeviceNum(k).Size = New System.Drawing.Size(54, 14)
+            DeviceNum(k).Size = New System.Drawing.Size(54, 20)
             DeviceNum(k).TextAlign = ContentAlignment.BottomLeft
             Dim eMargin9 As System.Windows.Forms.Padding = Me.DeviceNum(k).Margin
             DeviceNum(k).Margin = New System.Windows.Forms.Padding(eMargin9.Left, 4, eMargin9.Right, eMargin9.Bottom)
@@ -350,7 +350,7 @@ Partial Public Class MainForm
 
             '--- TAG NAME LABEL
             TagName(k) = New Label
-            TagName(k).Size = New System.Drawing.Size(140, 14)
+            TagName(k).Size = New System.Drawing.Size(140, 20)
             TagName(k).TextAlign = ContentAlignment.BottomLeft
             TagName(k).Margin = New System.Windows.Forms.Padding(0, 4, 0, 0)
             If i >= 0 Then
@@ -386,7 +386,7 @@ Partial Public Class MainForm
 
             '--- Flow Rate Label
             FlowRate(k) = New Label
-            FlowRate(k).Size = New System.Drawing.Size(110, 14)
+            FlowRate(k).Size = New System.Drawing.Size(110, 20)
             FlowRate(k).TextAlign = ContentAlignment.BottomLeft
             FlowRate(k).Margin = New System.Windows.Forms.Padding(0, 4, 0, 0)
             If i >= 0 Then
@@ -402,7 +402,7 @@ Partial Public Class MainForm
 
             '--- Totalizer Label
             Totalizer(k) = New Label
-            Totalizer(k).Size = New System.Drawing.Size(140, 14)
+            Totalizer(k).Size = New System.Drawing.Size(140, 20)
             Totalizer(k).TextAlign = ContentAlignment.BottomLeft
             Totalizer(k).Margin = New System.Windows.Forms.Padding(0, 4, 0, 0)
             If i >= 0 Then
@@ -417,7 +417,7 @@ Partial Public Class MainForm
 
             '--- AlarmStatus Image
             FlowAlarm(k) = New Label
-            FlowAlarm(k).Size = New System.Drawing.Size(44, 14)
+            FlowAlarm(k).Size = New System.Drawing.Size(44, 20)
             FlowAlarm(k).TextAlign = ContentAlignment.BottomLeft
             FlowAlarm(k).Margin = New System.Windows.Forms.Padding(0, 4, 0, 0)
             If i >= 0 Then FlowAlarm(k).Text = ComPorts.allPiDevices(i).FlowAlarmReading

@@ -74,7 +74,7 @@ Partial Public Class MainForm
         TableLayoutPanel1.RowStyles.Add(RowStyle1)
 
         DeviceNum(0) = New Windows.Forms.Label()
-        DeviceNum(0).Size = New System.Drawing.Size(54, 14)
+        DeviceNum(0).Size = New System.Drawing.Size(54, 20)
         DeviceNum(0).TextAlign = System.Drawing.ContentAlignment.BottomLeft
         Dim currDeviceMargin As Padding = DeviceNum(0).Margin
         DeviceNum(0).Margin = New Padding(currDeviceMargin.Left, 4, currDeviceMargin.Right, currDeviceMargin.Bottom)
@@ -88,7 +88,7 @@ Partial Public Class MainForm
 
 
         TagName(0) = New Windows.Forms.Label()
-        TagName(0).Size = New System.Drawing.Size(140, 14)
+        TagName(0).Size = New System.Drawing.Size(140, 20)
         TagName(0).TextAlign = System.Drawing.ContentAlignment.BottomLeft
         TagName(0).Margin = New Padding(0, 4, 0, 0)
 
@@ -118,7 +118,7 @@ Partial Public Class MainForm
 
 
         FlowRate(0) = New Windows.Forms.Label()  'Flow Reading
-        FlowRate(0).Size = New System.Drawing.Size(110, 14)
+        FlowRate(0).Size = New System.Drawing.Size(110, 20)
         FlowRate(0).TextAlign = System.Drawing.ContentAlignment.BottomLeft
         FlowRate(0).Margin = New Padding(0, 4, 0, 0)
 
@@ -130,7 +130,7 @@ Partial Public Class MainForm
 
 
         Totalizer(0) = New Windows.Forms.Label()
-        Totalizer(0).Size = New System.Drawing.Size(140, 14)
+        Totalizer(0).Size = New System.Drawing.Size(140, 20)
         Totalizer(0).TextAlign = System.Drawing.ContentAlignment.BottomLeft
         Totalizer(0).Margin = New Padding(0, 4, 0, 0)
 
@@ -144,7 +144,7 @@ Partial Public Class MainForm
 
 
         FlowAlarm(0) = New Windows.Forms.Label()  'Flow Alarm
-        FlowAlarm(0).Size = New System.Drawing.Size(44, 14)
+        FlowAlarm(0).Size = New System.Drawing.Size(44, 20)
         FlowAlarm(0).TextAlign = System.Drawing.ContentAlignment.BottomLeft
         FlowAlarm(0).Margin = New Padding(0, 4, 0, 0)
 

@@ -186,6 +186,7 @@ Public Class BusTests
                                    Assert.True(WaitFor(Function() form.AllPIallRead, 40000))
                                    Assert.Equal(3, form.TotalPIDev)
                                    Assert.Equal({"1", "2", "3"}, Enumerable.Range(0, 3).Select(Function(k) form.DeviceNum(k).Text))
+                                   Assert.All({form.DeviceNum(2), form.TagName(2), form.FlowRate(2), form.Totalizer(2), form.FlowAlarm(2)}, Sub(c) Assert.True(Drawn(c), c.Text))
                                    ' Row 2 (device 12): valve Auto and set point 40; the other rows stay closed.
                                    ' As a user does, each with the control in focus.
                                    form.ActiveControl = form.ValveMode(1)

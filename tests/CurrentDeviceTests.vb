@@ -80,6 +80,7 @@ Public Class CurrentDeviceTests
             Assert.True(WaitFor(Function() form.FlowRate(0).Text <> first), first)
             Assert.Matches("^-?\d+\.\d+ %$", form.FlowRate(0).Text)
             Assert.Equal("1", form.DeviceNum(0).Text)
+            Assert.All({form.DeviceNum(0), form.TagName(0), form.FlowRate(0), form.Totalizer(0), form.FlowAlarm(0)}, Sub(c) Assert.True(Drawn(c), c.Text))
         Finally
             StopUpdate(form)
         End Try
@@ -218,22 +219,23 @@ Public Class CurrentDeviceTests
     End Sub
 
     <Fact>
-    Public Sub DiagnosticEventsAreListedAndTheRegisterCanBeReset()
+    Public Sub ADeviceEventIsListedAndResetEventsRegisterClearsIt()
         Dim form = StartUpdate()
         Try
-            ' No reply the program parses fills the register (its five-field PI reply is never
-            ' requested), so the value it would hold is set here: bits 1 and 2.
-            ComPorts.allPiDevices(form.CurDevInd).DiagnosticEventReg = "0006"
-            Assert.True(WaitFor(Function() form.cmdResetDER.Visible))
-            Assert.Equal("1" & vbTab & "High Flow Alarm" & vbLf & "2" & vbTab & "Low Flow Alarm" & vbLf, form.txtEvRegister.Text.Replace(vbCr, ""))
-            Assert.True(Idle())
+            ' The stand-in keeps a high flow alarm in its event register until it is reset.
+            Choose(form, form.RadioButton5, form.ToolStripStatusLabel15, "VM: O")
+            If form.btnAlarmC.Text = "Enable Alarm" Then form.btnAlarmC.PerformClick()
+            Assert.True(WaitFor(Function() form.cmdResetDER.Visible AndAlso form.txtEvRegister.Text.Contains("1" & vbTab & "High Flow Alarm"), 15000), form.txtEvRegister.Text)
+            ' With the alarm off, Reset Events Register clears the register: the event goes (and
+            ' with it the list, unless another of the device's events is set again at once).
+            form.btnAlarmC.PerformClick()
+            Assert.True(WaitFor(Function() Dev().FlowAlarmMode = "D" AndAlso Idle()))
             form.cmdResetDER.PerformClick()
-            Assert.True(WaitFor(Function() form.lblTr.Text = "de,r"), form.lblTr.Text)
+            Assert.True(WaitFor(Function() Not form.txtEvRegister.Visible OrElse Not form.txtEvRegister.Text.Contains("High Flow Alarm"), 15000), form.txtEvRegister.Text)
+            Choose(form, form.RadioButton4, form.ToolStripStatusLabel15, "VM: A")
         Finally
-            ComPorts.allPiDevices(form.CurDevInd).DiagnosticEventReg = ""
             StopUpdate(form)
         End Try
-        Assert.False(form.cmdResetDER.Visible)
     End Sub
 
     <Fact>

@@ -14,6 +14,8 @@ Module Harness
     ' the main form from OnCreateMainForm, shown), on the stand-in device's port, in RS-232 mode.
     Friend Function Program() As MainForm
         If App Is Nothing Then
+            ' As the application framework's Main does before the first window.
+            Application.SetCompatibleTextRenderingDefault(False)
             BelraTra.My.MySettings.Default.ComPort = DevicePort
             BelraTra.My.MySettings.Default.InterfaceType = False
             BelraTra.My.MySettings.Default.OpenComPortOnStartup = False
@@ -104,6 +106,20 @@ Module Harness
             Application.DoEvents()
         Next
     End Sub
+
+    ' Whether the control draws anything inside its border, as it paints on screen (Mono draws no
+    ' text in a label lower than a line of its font).
+    Friend Function Drawn(ByVal c As Control) As Boolean
+        Using bmp As New Drawing.Bitmap(c.Width, c.Height)
+            c.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, c.Width, c.Height))
+            For x As Integer = 2 To c.Width - 3
+                For y As Integer = 2 To c.Height - 3
+                    If bmp.GetPixel(x, y).ToArgb() <> c.BackColor.ToArgb() Then Return True
+                Next
+            Next
+        End Using
+        Return False
+    End Function
 
     ' What the stand-in device answers to a command sent through the program's queue.
     Friend Function Device(ByVal command As String) As String

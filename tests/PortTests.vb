@@ -62,6 +62,12 @@ Public Class PortTests
         form.mnuCommands_OpenOrClosePort1.PerformClick()
         Assert.False(form.UserPort1.SelectedPort.IsOpen)
         Assert.Equal("Open COM Port", form.mnuCommands_OpenOrClosePort1.Text)
+        ' Opened again, each reply is read once: a second read would wait out the 5 s read
+        ' time-out and show its exception.
+        form.mnuCommands_OpenOrClosePort1.PerformClick()
+        Assert.Matches("^-?\d+\.\d+$", Device("f"))
+        Pump(6000)
+        Assert.DoesNotContain("Exception", form.rtbStatus.Text)
     End Sub
 
     <Fact>
@@ -75,10 +81,13 @@ Public Class PortTests
         form.rtbMonitor.Focus()
         Dim start As Integer = form.rtbMonitor.TextLength
         TypeKeys(form.rtbMonitor, "f" & vbCr)
-        ' The stand-in answers f with its flow value, which appears after the typed command.
-        Assert.True(WaitFor(Function() Text.RegularExpressions.Regex.IsMatch(form.rtbMonitor.Text.Substring(start), "^f\n-?\d+\.\d+")), form.rtbMonitor.Text)
+        ' The stand-in answers f with its flow value, which appears after the typed command; each
+        ' reply ends its line.
+        Assert.True(WaitFor(Function() Text.RegularExpressions.Regex.IsMatch(form.rtbMonitor.Text.Substring(start), "^f\n-?\d+\.\d+\n")), form.rtbMonitor.Text)
         ' The Communication Monitor shows the line received.
         Assert.Matches("^-?\d+\.\d+$", form.lblRs.Text)
+        TypeKeys(form.rtbMonitor, "mr,100" & vbCr)
+        Assert.True(WaitFor(Function() Text.RegularExpressions.Regex.IsMatch(form.rtbMonitor.Text.Substring(start), "^f\n-?\d+\.\d+\nmr,100\n\w+\n$")), form.rtbMonitor.Text)
         form.mnu_Commands_OpenTerminal.PerformClick()
         Assert.False(form.rtbMonitor.Visible)
     End Sub

@@ -7,8 +7,9 @@
 '   RS-485 form  "!addr,cmd,args"  -> "!addr,<payload>"  (answered only by a hosted address)
 ' Command line: the RS-485 addresses it hosts, default "11 12 13 14".
 ' Every reply comes from the state kept per device (flow, set point, valve, alarm, totalizer,
-' EEPROM registers, auto-zero, auto-tune...). Reply formats follow the parsers in src/ComPorts*.vb
-' (see shared/docs/device-protocol.md). An unknown command is answered with "?".
+' diagnostic event register, EEPROM registers, auto-zero, auto-tune...). Reply formats follow the
+' parsers in src/ComPorts*.vb (see shared/docs/device-protocol.md). An unknown command is answered
+' with "?".
 '
 ' Address change: "mw,1001,<newaddr>" (register 1001, not used anywhere in src) is answered
 ' "MW,1001,<newaddr>" from the old address, then the device answers only at <newaddr>.
@@ -106,6 +107,7 @@ Class Dev
     Dim Dac(5) As Double, Manual As Boolean, ValveDacSet As Boolean
     Dim CalT0 As Double
     Dim Q As Double, LastT As Double
+    Dim Events As Integer               ' diagnostic event register: bits as EventCodeDesc in src/ComPorts.vb
 
     Sub New(a As String, i As Integer)
         Addr = a : Idx = i
@@ -190,8 +192,13 @@ Class Dev
                 Dim f = ToUnits(FlowPct())
                 If f >= TStart Then Total += f * dt / TimeBase()
                 If TLimit > 0 And Total >= TLimit Then
+                    Events = Events Or 16                                 ' Totalizer#1 > Limit
                     If TAction = "C" Then Total = TLimit : TRun = False : Valve = "C"
                 End If
+            End If
+            If AlMode = "E" Then                                          ' kept until "de,r"
+                If FlowPct() > AlHi Then Events = Events Or 2            ' High Flow Alarm
+                If FlowPct() < AlLo Then Events = Events Or 4            ' Low Flow Alarm
             End If
         End While
     End Sub
@@ -369,7 +376,8 @@ Class Dev
                 AtLevel = l : AtRun = True : AtT0 = Now()
                 Return "AT" & l
             Case "de"
-                Return "DE,0000"
+                If a0 = "r" Then Events = 0
+                Return "DE:" & Events.ToString("X4")
         End Select
         Return "?"
     End Function
