@@ -150,6 +150,7 @@ Partial Class GasTablePanel
         Me.lbGasTableName.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.lbGasTableName.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lbGasTableName.Location = New System.Drawing.Point(233, 43)
+        Me.lbGasTableName.MinimumSize = New System.Drawing.Size(0, 19)
         Me.lbGasTableName.Name = "lbGasTableName"
         Me.lbGasTableName.Size = New System.Drawing.Size(32, 19)
         Me.lbGasTableName.TabIndex = 25

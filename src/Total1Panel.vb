@@ -133,9 +133,9 @@ Public Class Total1Panel
             CurTotalAction = "N"
         End If
         If CurTotaluModeString = "E" Then
-            ' Commands go out only when enabled and at least one of start flow, limit, action or
-            ' mode differs from the stored device values.
-            If LimitsChanged() = True Then
+            ' Commands go out only when enabled, at least one of start flow, limit, action or mode
+            ' differs from the stored device values, and CheckLimits accepts the start flow.
+            If LimitsChanged() = True AndAlso CheckLimits(txtAlarmHFL.Text) Then
 
                 ' Rounds the start flow to at most two decimals, e.g. "5.678" gives "5.68" and
                 ' "12" gives "12.0".

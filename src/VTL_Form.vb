@@ -309,15 +309,15 @@ Public Class VTL_Form
         For jj = 0 To 9
             If jj < 9 Then  ' Chk first n-1 elements for monotonic behavior
                 ' Each entry must be strictly greater than the next. Equal neighbours are
-                ' rejected.
-                If CInt(txtFreqVal(jj).Text) <= CInt(txtFreqVal(jj + 1).Text) Then
+                ' rejected, and so is an empty box (Val gives 0).
+                If Val(txtFreqVal(jj).Text) <= Val(txtFreqVal(jj + 1).Text) Then
                     ErrFlag = True
                     MessageBox.Show("VLT Counts Values are not monotonic: [" + txtFreqVal(jj).Text + "] must be > [" + txtFreqVal(jj + 1).Text + "] " + vbCrLf + _
                         "Please correct settings and try again!")
                     Exit Sub
                 End If
             Else
-                If CInt(txtFreqVal(jj).Text) <> 0 Then    ' Chk 10th element  for zeroness
+                If Val(txtFreqVal(jj).Text) <> 0 Or txtFreqVal(jj).Text = "" Then    ' Chk 10th element  for zeroness
                     ErrFlag = True
                     MessageBox.Show("VLT Counts Value for index 40 must be zero: [" + txtFreqVal(jj).Text + "] " + vbCrLf + _
                     "Please correct settings and try again!")

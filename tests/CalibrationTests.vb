@@ -212,13 +212,13 @@ Public Class CalibrationTests
         AnswerBoxes(Ok)
         WhenShown(Of VTL_Form)(Sub(dlg)
                                    WaitFor(Function() dlg.EELoaded AndAlso Idle())
-                                   ' 900, 900, 700 ... 0 does not fall; 900 ... 100, 5 does not end at zero.
-                                   For Each last In {"0", "5"}
+                                   ' 900, 900, 700 ... 0 does not fall; 900 ... 100, 5 does not end at zero; a
+                                   ' box left empty (in the table or the last one) holds no count.
+                                   For Each change In {"1=900", "9=5", "4=", "9="}
                                        For i = 0 To 9
                                            dlg.txtFreqVal(i).Text = CStr((9 - i) * 100)
                                        Next
-                                       dlg.txtFreqVal(9).Text = last
-                                       If last = "0" Then dlg.txtFreqVal(1).Text = "900"
+                                       dlg.txtFreqVal(CInt(change.Split("="c)(0))).Text = change.Split("="c)(1)
                                        AnswerBoxes(Sub(f) boxes += 1)
                                        dlg.btnUpload.PerformClick()
                                        WaitFor(Function() boxes > 0 AndAlso Not dlg.Timer2.Enabled)
@@ -227,7 +227,7 @@ Public Class CalibrationTests
                                    dlg.Button1.PerformClick()
                                End Sub)
         form.ValveTableLinToolStripMenuItem.PerformClick()
-        Assert.Equal(2, boxes)
+        Assert.Equal(4, boxes)
         Assert.Equal(before, Device("mr,56"))
     End Sub
 

@@ -119,6 +119,7 @@ Public Class DeviceSettingsTests
                                            p.NumericUpDown1.Value = 3
                                            Press(p.ExececuteMethodButton)
                                            Assert.True(WaitFor(Function() p.lbGasTableName.Text = "CO2" AndAlso Idle()))
+                                           Assert.True(Drawn(p.lbGasTableName))
                                        End Sub)
             Assert.Equal("2", Dev().GasTableNumber)
             Assert.Equal("Gas Table: 3 CO2", form.ToolStripStatusLabel10.Text)
@@ -166,8 +167,18 @@ Public Class DeviceSettingsTests
             OnPage("Flow Totalizer", Sub()
                                         p.RadioButton1.Checked = True
                                         p.RadioButton4.Checked = True
-                                        Type(p.txtAlarmHFL, "2.5")
                                         Type(p.txtAlarmLFL, "1500")
+                                        ' A start flow over 100 %FS is refused with the page's message; nothing is sent.
+                                        Dim refused As Boolean = False
+                                        WhenShown(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f)
+                                                                                                       refused = True
+                                                                                                       Answer(f, DialogResult.OK)
+                                                                                                   End Sub)
+                                        Type(p.txtAlarmHFL, "150")
+                                        Press(p.ExececuteMethodButton)
+                                        Assert.True(refused)
+                                        Assert.Equal(before.StartTotal1atFlow, Dev().StartTotal1atFlow)
+                                        Type(p.txtAlarmHFL, "2.5")
                                         Press(p.ExececuteMethodButton)
                                     End Sub)
             Assert.Equal(2.5, Dev().StartTotal1atFlow)
