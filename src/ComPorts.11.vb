@@ -302,6 +302,8 @@ Partial Public Class ComPorts
                 End If
 
         End Select
+        ' Every case returns early on a refused reply, so a matched case reaching here accepted one.
+        entries = 1
 
 
         ' Runs after every reply that gets past the checks above, and also when the argument
@@ -353,6 +355,7 @@ Partial Public Class ComPorts
 
 
         If (entries = No_Response) Then True_Flag = True
+        Return True_Flag
 
     End Function
 
@@ -412,6 +415,7 @@ Partial Public Class ComPorts
                 End If
         End Select
 
+        If (No_Response = 1) Then True_Flag = True
         Return True_Flag
 
 

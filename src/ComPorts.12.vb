@@ -463,9 +463,9 @@ Partial Public Class ComPorts
                         If PositionCol > 0 Then
                             MessageSnippet = Left(temp, PositionCol - 1)
 
-                            ' CInt throws on a non-numeric index field. The match rejects a reply
+                            ' Val reads a non-numeric index field as 0. The match rejects a reply
                             ' that belongs to a write at a different index.
-                            If CInt(MessageSnippet) = IndexEE Then
+                            If Val(MessageSnippet) = IndexEE Then
                                 ' The value is everything after the second comma, so it may itself
                                 ' contain commas.
                                 CommandType = Mid(temp, PositionCol + 1)
@@ -500,6 +500,7 @@ Partial Public Class ComPorts
                                                 Return returnStatus
 
                                     End Select
+                                    returnStatus = True
 
                                 Else
                                     Console.WriteLine("The length of second argument in MW command is zero")
@@ -534,6 +535,7 @@ Partial Public Class ComPorts
 
         Else
         End If
+        Return returnStatus
 
 
     End Function

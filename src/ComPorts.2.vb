@@ -94,6 +94,7 @@ Partial Public Class ComPorts
         End If
 
         If ArgCounter = NumOfParameters Then MessageComplete = True
+        Return MessageComplete
 
     End Function
 

@@ -219,7 +219,7 @@ Partial Class ComPorts
                     Console.WriteLine("Wrong number of arguments")
                     Return Result
                 End If
-            Case "s"
+            Case "s", "S"
                 If myCommandInfo.NumOfArg = 1 Then
                     ALen = Len(Reply)
                     If ALen = 1 Then
@@ -388,9 +388,10 @@ Partial Class ComPorts
                             My.Forms.EL_FromEE.Label3.Visible = False
                         End If
                     Else
-                        ' Any reply other than ZE or ZD must contain a comma. Without one, j is 0
-                        ' and Left with a length of -1 throws.
+                        ' Any reply other than ZE or ZD is split at its comma. Without one, the
+                        ' whole reply is taken as the prefix and the value is empty.
                         j = InStr(Reply, Delimiter)
+                        If j = 0 Then j = Len(Reply) + 1
                         Reply_U = Microsoft.VisualBasic.Left(Reply, j - 1)
                         If My.Forms.Diagnostic.FormCompLoaded Then
                             My.Forms.Diagnostic.lblDescr(3).Text = Reply
@@ -487,6 +488,7 @@ Partial Class ComPorts
                     Return Result
                 End If
         End Select
+        If Z_ArgPtr = Expected_Z_Count Then Result = True
         Return Result
 
     End Function

@@ -108,19 +108,17 @@ Partial Public Class ComPorts
                                                 argStr = Mid(argStr, Loc + 1)
                                                 If Len(argStr) > 0 Then
                                                     ' The latch is whatever follows the last comma. It
-                                                    ' is written to the device record only while the
-                                                    ' panel is open; otherwise PresAlarmLatch keeps its
-                                                    ' previous value.
+                                                    ' is written to the device record, and to the check
+                                                    ' box only while the panel is open.
                                                     tmpData = argStr                        ' Latch argument
-                                                    If Not bControlPanel Then
-                                                        If Val(tmpData) = 1 Then
-                                                            allGiDevices(MainForm.CurDevInd).PresAlarmLatch = True
-                                                            PresAlarmPanel.GetInstance.CheckBox3.Checked = True
-                                                        Else
-                                                            allGiDevices(MainForm.CurDevInd).PresAlarmLatch = False
-                                                            PresAlarmPanel.GetInstance.CheckBox3.Checked = False
-                                                        End If
+                                                    If Val(tmpData) = 1 Then
+                                                        allGiDevices(MainForm.CurDevInd).PresAlarmLatch = True
+                                                        If Not bControlPanel Then PresAlarmPanel.GetInstance.CheckBox3.Checked = True
+                                                    Else
+                                                        allGiDevices(MainForm.CurDevInd).PresAlarmLatch = False
+                                                        If Not bControlPanel Then PresAlarmPanel.GetInstance.CheckBox3.Checked = False
                                                     End If
+                                                    ArgCounter = ArgCounter + 1
                                                 Else
                                                     Console.WriteLine("Argument#6 is missing")
                                                     Exit Function
@@ -571,8 +569,9 @@ Partial Public Class ComPorts
 
             Case "z"
                 If myCommandInfo.NumOfArg = 1 Then
-                    ArgId = 0
+                    ArgId = 1
                     If Reply = "TZ" Then
+                        ArgCounter = ArgCounter + 1
                         allPiDevices(MainForm.CurDevInd).Total1Reading = "0.0"
                         If Not bT1ControlPanel Then
                             Total1Panel.GetInstance.lblToalReading.Text = "0.0"

@@ -121,9 +121,9 @@ Partial Public Class ComPorts
                                                 ' On this panel txtAlarmLFL shows the active time.
                                                 PulseOutput.GetInstance.txtAlarmLFL.Text = ch2
 
-                                                I += 1
-
                                             End If
+
+                                            I += 1
 
                                         Else
                                             Console.WriteLine("Fourth argument is missing")

@@ -322,6 +322,7 @@ Partial Public Class ComPorts
         If density = NumOfData Then
             ResultBol = True
         End If
+        Return ResultBol
     End Function
 
     ''' <summary>
@@ -571,6 +572,7 @@ Partial Public Class ComPorts
         If density = NumOfData Then
             ResultBol = True
         End If
+        Return ResultBol
     End Function
 
     ''' <summary>
@@ -675,6 +677,7 @@ Partial Public Class ComPorts
         If density = NumOfData Then
             ResultBol = True
         End If
+        Return ResultBol
 
     End Function
     ''' <summary>
@@ -746,6 +749,7 @@ Partial Public Class ComPorts
         If density = NumOfData Then
             ResultBol = True
         End If
+        Return ResultBol
 
 
     End Function

@@ -74,6 +74,7 @@ Partial Public Class ComPorts
         If NumDFarguments = curTag Then
             retval = True
         End If
+        Return retval
 
     End Function
 
@@ -247,6 +248,7 @@ Partial Public Class ComPorts
         If NumDFarguments = curTag Then
             retval = True
         End If
+        Return retval
 
     End Function
 
@@ -276,6 +278,7 @@ Partial Public Class ComPorts
                     ' The whole reply must equal "KD", and no payload is read.
                     If Reply = "KD" Then
                         allGiDevices(MainForm.CurDevInd).KfactorMode = "D"
+                        NumDFarguments = NumDFarguments + 1
                         ' This is serialized after KfactorMode is set, so the saved record
                         ' includes the new mode.
                         My.Settings.AppdbData(MainForm.CurDevInd) = BusSettingsDialog.GetStringRecord(MainForm.CurDevInd)
@@ -347,6 +350,7 @@ Partial Public Class ComPorts
                         If Len(RightReadSideStr) > 0 Then
                             allGiDevices(MainForm.CurDevInd).KFUserDefindVal = RightReadSideStr
                             allGiDevices(MainForm.CurDevInd).KfactorMode = "E"
+                            NumDFarguments = NumDFarguments + 1
                             ' KFUserDefindVal and KfactorMode are both set before this save, so
                             ' the saved record holds both.
                             My.Settings.AppdbData(MainForm.CurDevInd) = BusSettingsDialog.GetStringRecord(MainForm.CurDevInd)
@@ -365,6 +369,7 @@ Partial Public Class ComPorts
         If NumDFarguments = curTag Then
             retval = True
         End If
+        Return retval
 
     End Function
 
@@ -589,6 +594,7 @@ Partial Public Class ComPorts
         If NumDFarguments = curTag Then
             retval = True
         End If
+        Return retval
 
     End Function
 

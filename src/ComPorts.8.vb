@@ -278,6 +278,7 @@ Friend Function Process_NG_Message(ByVal Reply As String) As Boolean
     If (ArgsActuallyReceived = NumOfArgToExpect) Then
         Res = True
     End If
+    Process_NG_Message = Res
 
 End Function            '. 8/5/13
 ''' <summary>
@@ -423,6 +424,7 @@ Friend Function Process_DE_Message(ByVal Reply As String) As Boolean
     If ArgsActuallyReceived = ArgToExpect Then
         Res = True
     End If
+    Process_DE_Message = Res
 
 End Function
 
@@ -519,6 +521,7 @@ Friend Function Process_DM_Message(ByVal Reply As String) As Boolean
     If ArgsActuallyReceived = ArgToExpect Then
         Res = True
     End If
+    Process_DM_Message = Res
 
 End Function
 ''' <summary>
@@ -604,6 +607,7 @@ Friend Function Process_DL_Message(ByVal Reply As String) As Boolean
     If ArgsActuallyReceived = ArgToExpect Then
         Res = True
     End If
+    Process_DL_Message = Res
 
 End Function
 ''' <summary>
@@ -978,6 +982,7 @@ Friend Function Process_SL_Message(ByVal Reply As String) As Boolean
     If ArgsActuallyReceived = ArgToExpect Then
         Res = True
     End If
+    Process_SL_Message = Res
 
 End Function
 

@@ -190,6 +190,7 @@ Partial Public Class ComPorts
                                     Next Ind
                                 End If
                             End If
+                            DataCounter = DataCounter + 1
 
                         Else
                             Console.WriteLine("Data Field #1 is missing")
@@ -213,6 +214,7 @@ Partial Public Class ComPorts
         If DataCounter = NumOfData Then
             Done = True
         End If
+        Process_L_Message = Done
 
     End Function
 
@@ -600,6 +602,7 @@ Partial Public Class ComPorts
                                     Next Ind
                                 End If
                             End If
+                            DataCounter = DataCounter + 1
                         Else
                             Console.WriteLine("Data Field #1 is missing")
                             Process_PS_Message = Done
@@ -622,6 +625,7 @@ Partial Public Class ComPorts
         If DataCounter = NumOfData Then
             Done = True
         End If
+        Process_PS_Message = Done
 
     End Function
 
@@ -797,6 +801,7 @@ Partial Public Class ComPorts
         If DataCounter = NumOfData Then
             Done = True
         End If
+        Process_F_Message = Done
 
     End Function
 
