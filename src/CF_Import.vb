@@ -22,9 +22,11 @@ Public Class CF_Import
     End Sub
 
     ''' <summary>
-    ''' Hides rather than closes, so the instance keeps its fields and loaded values.
+    ''' Stops an upload in progress and hides rather than closes, so the instance keeps its fields
+    ''' and loaded values.
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Timer1.Stop()
         Me.Hide()
     End Sub
 
@@ -55,10 +57,12 @@ Public Class CF_Import
                             ReadLine = streamReader.ReadLine()
                             ' Each line is taken as a name, a delimiter and a value, and only the
                             ' text after the first delimiter is kept.
+                            FieldDelimiter = vbTab
+                            FieldDelimiterFound = False
                             tabPosition = InStr(ReadLine, FieldDelimiter)           'Check if string has TABs
 
-                            ' Once a line without a tab is seen, FieldDelimiter stays a comma for
-                            ' the rest of the file.
+                            ' A line without a tab is tried with a comma; the next line starts
+                            ' again with a tab.
                             If (tabPosition = 0) Then                               'IF no TABs, check if it uses commas
                                 FieldDelimiter = ","
                                 ' FieldDelimiter is now a single character in both cases.
@@ -121,6 +125,8 @@ Public Class CF_Import
                     Button1.Enabled = True
                 End If
             Catch Ex As Exception
+                Array_Loaded = False
+                Button1.Enabled = False
                 MessageBox.Show("Cannot read file from disk. Original error: " & Ex.Message)
             Finally
                 ' Check this again, since we need to make sure we didn't throw an exception on open.

@@ -276,6 +276,7 @@ Partial Public Class ComPorts
                                             If Val(PID_Form.lbPID_D.Text) > 0 Then
                                                 PID_Form.lbPID_D.BackColor = Color.Yellow
                                             End If
+                                            returnStatus = True
 
                                         Else
                                             Console.WriteLine("D parameter is missing for AT,S command")
@@ -343,6 +344,7 @@ Partial Public Class ComPorts
                                                 PID_Form.txtPID_I.Text = PID_Form.lbPID_I.Text
                                                 PID_Form.txtPID_D.Text = PID_Form.lbPID_D.Text
                                             End If
+                                            returnStatus = True
 
                                         Else
                                             Console.WriteLine("D parameter is missing for AT,S command")
@@ -396,6 +398,7 @@ Partial Public Class ComPorts
                                 ' active. Any mismatch leaves the flag unchanged.
                                 If Val(MessageSnippet) = Val(myCommandInfo.Arguments(0)) Then
                                     MainForm.ATProcessActive = True
+                                    returnStatus = True
                                 End If
                             Else
                                 Console.WriteLine("No AT prefix in AT command reply")
@@ -414,6 +417,7 @@ Partial Public Class ComPorts
                     Return returnStatus
                 End If
         End Select
+        Return returnStatus
 
 
     End Function

@@ -25,8 +25,9 @@ Public Class Diagnostic
     End Sub
 
     ''' <summary>
-    ''' Counts the checked read boxes 0 to 10 and picks the poll interval from that count: fewer
-    ''' than 5 gives 1 s, fewer than 10 gives 2 s, otherwise 3 s.
+    ''' Counts the checked read boxes 0 to 10 and picks the poll interval from that count, as
+    ''' CheckBox_Click does: fewer than 5 without box 2 gives 1 s, fewer than 10 gives 2.5 s,
+    ''' otherwise 3 s.
     ''' </summary>
     Private Sub Diagnostic_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -44,10 +45,10 @@ Public Class Diagnostic
 
         ComNumHold = ComNum
         Timer1.Enabled = True
-        If ComNum < 5 Then
+        If ComNum < 5 And Not chkMask(2).Checked Then
             Timer1.Interval = 1000
         ElseIf ComNum < 10 Then
-            Timer1.Interval = 2000
+            Timer1.Interval = 2500
         Else
             Timer1.Interval = 3000
         End If
@@ -230,7 +231,7 @@ Public Class Diagnostic
             Select Case KeyAsciiValue
                 Case Is = 13 ' Enter key.
                     ' DAC counts must lie in 0 to 4095, which is 4096 values.
-                    If CInt(txtDAC1.Text) >= 0 And CInt(txtDAC1.Text) < 4096 Then
+                    If txtDAC1.Text <> "" And Val(txtDAC1.Text) >= 0 And Val(txtDAC1.Text) < 4096 Then
                         ComPorts.SendComandToTxQueue("write,0," & txtDAC1.Text)
                     Else
                         MessageBox.Show("DAC0 Value is out of the range [0-4095] counts: " & txtDAC1.Text &
@@ -324,7 +325,7 @@ Public Class Diagnostic
                     ' The range 0 to 120 is inclusive; 100 is full scale and 120 is 20 percent
                     ' over it.
                     If Val(txtmACh2.Text) >= 0 And Val(txtmACh2.Text) <= 120 Then
-                        ComPorts.SendComandToTxQueue("s," & txtmACh2.Text)
+                        ComPorts.SendComandToTxQueue("s," & Val(txtmACh2.Text))
                     Else
                         MessageBox.Show("Set Point Value is out of the range [0-120.0] %F.S.: " & txtmACh2.Text &
                         vbCrLf & "Please correct settings and try again!")
@@ -494,7 +495,7 @@ Public Class Diagnostic
             Select Case KeyAsciiValue
                 Case Is = 13 ' Enter key.
 
-                    If CInt(txtDAC1Reg.Text) >= 0 And CInt(txtDAC1Reg.Text) < 4096 Then
+                    If txtDAC1Reg.Text <> "" And Val(txtDAC1Reg.Text) >= 0 And Val(txtDAC1Reg.Text) < 4096 Then
                         ComPorts.SendComandToTxQueue("write,1," & txtDAC1Reg.Text)
                     Else
                         MessageBox.Show("DAC1 Value is out of the range [0-4095] counts: " & txtDAC1Reg.Text &
@@ -518,7 +519,7 @@ Public Class Diagnostic
         If Not IsNumeric(Chr(KeyAsciiValue)) And KeyAsciiValue <> 8 Then
             Select Case KeyAsciiValue
                 Case Is = 13 ' Enter key
-                    If CInt(txtDAC2Reg.Text) >= 0 And CInt(txtDAC2Reg.Text) < 4096 Then
+                    If txtDAC2Reg.Text <> "" And Val(txtDAC2Reg.Text) >= 0 And Val(txtDAC2Reg.Text) < 4096 Then
                         ComPorts.SendComandToTxQueue("write,2," & txtDAC2Reg.Text)
                     Else
                         MessageBox.Show("DAC2 Value is out of the range [0-4095] counts: " & txtDAC2Reg.Text &
@@ -542,7 +543,7 @@ Public Class Diagnostic
         If Not IsNumeric(Chr(KeyAsciiValue)) And KeyAsciiValue <> 8 Then
             Select Case KeyAsciiValue
                 Case Is = 13 ' Enter key.
-                    If CInt(txtDAC3Reg.Text) >= 0 And CInt(txtDAC3Reg.Text) < 4096 Then
+                    If txtDAC3Reg.Text <> "" And Val(txtDAC3Reg.Text) >= 0 And Val(txtDAC3Reg.Text) < 4096 Then
                         ComPorts.SendComandToTxQueue("write,3," & txtDAC3Reg.Text)
                     Else
                         MessageBox.Show("DAC3 Value is out of the range [0-4095] counts: " & txtDAC3Reg.Text &

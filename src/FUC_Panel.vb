@@ -109,10 +109,10 @@ Public Class FUC_Panel
         End If
 
         ' Val compares numerically, so "5" against "5.0" sends nothing. Val reads only the leading
-        ' number: "12abc" gives 12, and empty text gives 0.
+        ' number: "12abc" gives 12, and empty text gives 0. The number read is what is sent.
         If Val(TextBox3P.Text) <> Val(allGiDevices(MainForm.CurDevInd).SavedSetPoint) Then
             If Val(TextBox3P.Text) >= 0.0 Then
-                SendComandToTxQueue("s," + TextBox3P.Text)
+                SendComandToTxQueue("s," & Val(TextBox3P.Text))
                 iCmd += 1
             Else
                 MessageBox.Show("Set Point Value can NOT be negativ [" + TextBox3P.Text + "] " + ControlChars.CrLf + "Please correct settings and try again!")
@@ -155,7 +155,7 @@ Public Class FUC_Panel
             If chrKeyPress = 13 Then
                 If Val(TextBox3P.Text) <> Val(allGiDevices(MainForm.CurDevInd).SavedSetPoint) Then
                     If Val(TextBox3P.Text) >= 0.0 Then
-                        SendComandToTxQueue("s," + TextBox3P.Text)
+                        SendComandToTxQueue("s," & Val(TextBox3P.Text))
                     Else
                         MessageBox.Show("Set Point Value can NOT be negativ [" + TextBox3P.Text + "] " + ControlChars.CrLf + "Please correct settings and try again!")
                     End If
@@ -188,12 +188,13 @@ Public Class FUC_Panel
 
     ''' <summary>
     ''' This runs when RadioButton1 is checked or unchecked, including when RadioButton2 is clicked
-    ''' or UpdateParameters sets the buttons. Each change queues an m command at once, in lowercase.
+    ''' or UpdateParameters sets the buttons. A change to a mode the device is not in queues an m
+    ''' command at once, in lowercase; setting the buttons from the stored mode sends nothing.
     ''' </summary>
     Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
         If RadioButton1.Checked = True Then
-            SendComandToTxQueue("m,a")
-        Else
+            If allGiDevices(MainForm.CurDevInd).SetRefMode <> "A" Then SendComandToTxQueue("m,a")
+        ElseIf allGiDevices(MainForm.CurDevInd).SetRefMode <> "D" Then
             SendComandToTxQueue("m,d")
         End If
     End Sub

@@ -139,7 +139,9 @@ Public Class FindDirectoriesPanel
         commands += 1
         ' Indexes 0-7 are fixed units, sent as just the name. Index 8 ("UD") also sends the factor
         ' text and the time base letter, for example "u,UD,2.5,M".
-        If cmbVolUnits.SelectedIndex < 8 Then
+        If cmbVolUnits.SelectedIndex = -1 Then
+            ' No unit is selected, so no u command is sent.
+        ElseIf cmbVolUnits.SelectedIndex < 8 Then
             SendComandToTxQueue("u," & cmbVolUnits.SelectedItem.ToString)
         Else
             Dim UDTimeBase As String = "M"
@@ -181,9 +183,10 @@ Public Class FindDirectoriesPanel
         Else
             Dim txtTMP As String
             ' Val reads only the leading numeric part of the text, and empty text gives 0, which
-            ' the range check rejects. A rejected value sends no k command.
+            ' the range check rejects. A rejected value sends no k command; an accepted one sends
+            ' the number read.
             If CheckLimits(Val(txtUDKfactor.Text)) Then
-                txtTMP = txtUDKfactor.Text
+                txtTMP = Val(txtUDKfactor.Text)
                 SendComandToTxQueue("k,e," & txtTMP)
             End If
         End If

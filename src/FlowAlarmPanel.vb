@@ -96,7 +96,7 @@ Public Class FlowAlarmPanel
         Dim KeyAscii As Integer = Asc(e.KeyChar)
 
         ' Only digits, backspace (8) and period (46) get through. Repeated periods are allowed and
-        ' are cut off later by Val.
+        ' are cut off later by Val, whose number is what is sent.
         If Not IsNumeric(Chr(KeyAscii)) And (KeyAscii <> 8) And KeyAscii <> 46 Then
             KeyAscii = 0
         End If
@@ -146,9 +146,9 @@ Public Class FlowAlarmPanel
 
                 If CheckLimits(strHFL, strLFL) Then
                     ' Set internal mass flow alarm level for sensor 
-                    ComPorts.SendComandToTxQueue("a,h," & strHFL)
+                    ComPorts.SendComandToTxQueue("a,h," & Val(strHFL))
 
-                    ComPorts.SendComandToTxQueue("a,l," & strLFL)
+                    ComPorts.SendComandToTxQueue("a,l," & Val(strLFL))
                 End If
 
                 ' Activate new settings

@@ -90,6 +90,7 @@ Partial Public Class MainForm
         myReader.Rtf = rtbMonitor.SelectedRtf
         rtbMonitor.Clear()
         rtbMonitor.Rtf = myReader.Rtf
+        myReader.Dispose()
         myReader = Nothing
         ' Puts the caret at the end so later text goes after the kept tail.
         rtbMonitor.SelectionStart = rtbMonitor.TextLength
@@ -408,7 +409,8 @@ Partial Public Class MainForm
 
         Loop While nPos
         nDataLen = Len(Data)
-        For nPos = 1 To nDataLen
+        ' From the end, so removing a character shifts only what has been checked already.
+        For nPos = nDataLen To 1 Step -1
             ch = Mid$(Data, nPos, 1)
             nAsc = Asc(ch)
             If nAsc > 126 Or nAsc < 32 Then

@@ -494,7 +494,7 @@ Partial Public Class MainForm
             If (savedPVSampleInt >= 250) Then
                 Me.tmrAllPIRead.Interval = savedPVSampleInt
             Else
-                Me.tmrAllPIRead.Interval = 200  ' minimum allowed time
+                Me.tmrAllPIRead.Interval = 250  ' minimum allowed time
             End If
             AllPIallRead = False
             Me.GroupBox3.Text = "Controllers PI Data"

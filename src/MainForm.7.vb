@@ -471,9 +471,9 @@ Partial Public Class MainForm
         Dim activeControl As Control = FindFocussedControl(Me)
 
         ' Row index comes from TabIndex: valve boxes use 51 + 2k (odd), set point boxes use 50 +
-        ' 2k. For example, TabIndex 57 gives (57 - 51) / 2 = 3, row 3. The row comes from the
-        ' focused control, not from sender.
-        If activeControl.TabIndex >= 51 Then
+        ' 2k. For example, TabIndex 57 gives (57 - 51) / 2 = 3, row 3. Only a change made in the
+        ' focused valve box is sent, so a selection set while building the table sends nothing.
+        If activeControl Is sender Then
             Dim k As Integer = ((activeControl.TabIndex - 51) / 2)
             Dim i As Integer = AllPIDevIndexes(k)
             If Len(ValveMode(k).SelectedItem.ToString) > 0 Then

@@ -141,7 +141,7 @@ Public Class Total1Panel
                 ' "12" gives "12.0".
                 hf = Format(Val(txtAlarmHFL.Text), "#0.0#")
 
-                lf = txtAlarmLFL.Text
+                lf = Val(txtAlarmLFL.Text)
                 ' A start flow of zero or below queues "t,s,n" instead of a flow value.
                 If Val(txtAlarmHFL.Text) <= 0 Then
                     ComPorts.SendComandToTxQueue("t,s,n")
@@ -149,7 +149,7 @@ Public Class Total1Panel
                     ComPorts.SendComandToTxQueue("t,s,f," + hf)
                 End If
                 If Val(txtAlarmLFL.Text) > 0 Then
-                    ' A positive limit is sent exactly as typed. A zero or negative limit that
+                    ' A positive limit is sent as the number Val reads. A zero or negative limit that
                     ' differs from the stored one is replaced by -1.0, written back to the box,
                     ' and sent. A non-positive limit equal to the stored one queues no limit
                     ' command.

@@ -67,6 +67,7 @@ Public Class VTL_Form
             lblUnits.Text = allGiDevices(MainForm.CurDevInd).VolFlowUnits
             ValveModeHold = allGiDevices(MainForm.CurDevInd).ValveMode
             EELoaded = True
+            ProgressBar1.Visible = False
             ' RadioButton4 starts unchecked, so checking it here raises
             ' RadioButton4_CheckedChanged. That handler puts the device in manual mode and stops
             ' Timer1, so polling stays off until auto mode is chosen.
@@ -102,7 +103,7 @@ Public Class VTL_Form
                 Next
                 If (FreqInd >= 0 And FreqInd < 10) Then
                     ' Chk if value entered is within range
-                    If Val(txtFreqVal(FreqInd).Text) >= 0 And Val(txtFreqVal(FreqInd).Text) <= 4095 Then
+                    If txtFreqVal(FreqInd).Text <> "" And Val(txtFreqVal(FreqInd).Text) >= 0 And Val(txtFreqVal(FreqInd).Text) <= 4095 Then
                         ' Example: row 3 maps to 58 - 6 = 52.
                         EEInd = 58 - FreqInd * 2
                         If EEInd >= 40 And EEInd <= 58 Then

@@ -237,6 +237,7 @@ Public Class CalibrationTests
         Dim d = BelraTra.My.MyProject.Forms.Diagnostic
         Dim low, high As Double
         Dim ain As String = ""
+        Dim refused As Boolean = False
         WhenShown(Of Diagnostic)(Sub(dlg)
                                      Idle()
                                      dlg.RadioButton2.Checked = True
@@ -253,6 +254,10 @@ Public Class CalibrationTests
                                      WaitFor(Function() Val(dlg.lblDescr(0).Text) > 70, 20000)
                                      high = Val(dlg.lblDescr(0).Text)
                                      dlg.CheckBox3.Checked = True
+                                     ' An empty DAC box gets the range message.
+                                     dlg.txtDAC1Reg.Text = ""
+                                     AnswerBoxes(Sub(f) refused = True)
+                                     TypeKeys(dlg.txtDAC1Reg, vbCr)
                                      dlg.txtDAC1Reg.Text = "1000"
                                      TypeKeys(dlg.txtDAC1Reg, vbCr)
                                      WaitFor(Function() dlg.lblDescr(1).Text = "AIN:999", 20000)
@@ -264,6 +269,7 @@ Public Class CalibrationTests
         form.DiagnosticToolStripMenuItem.PerformClick()
         Assert.True(low > 0 AndAlso low < 15 AndAlso high > 70, low & " " & high)
         Assert.Equal("AIN:999", ain)
+        Assert.True(refused)
         Assert.False(d.FormCompLoaded)
         Assert.True(Idle())
         Assert.Equal("Update Disabled: N", d.lblADUstatus.Text)

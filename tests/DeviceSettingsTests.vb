@@ -141,7 +141,8 @@ Public Class DeviceSettingsTests
             OnPage("Flow Alarm", Sub()
                                     p.RadioButton1.Checked = True
                                     Type(p.txtAlarmHFL, "80")
-                                    Type(p.txtAlarmLFL, "10.5")
+                                    ' A second period typed is cut off by the page's Val, as it checks.
+                                    Type(p.txtAlarmLFL, "10.5.")
                                     Press(p.ExececuteMethodButton)
                                 End Sub)
             Assert.Equal(80.0, Dev().HighFlowAlarmLimit)
@@ -227,7 +228,13 @@ Public Class DeviceSettingsTests
         Dim form = Program()
         Dim p = FUC_Panel.GetInstance()
         Dim before As String = ""
+        OpenPort()
+        Dim refMode As String = Device("m,s")
         Try
+            ' Showing a record's mode on the page leaves the device's mode alone, even when the
+            ' record is out of date with the device.
+            Send("m,d")
+            ComPorts.allGiDevices(Program().CurDevInd).SetRefMode = "A"
             OnPage("General Settings", Sub()
                                           before = Dev().ValveMode
                                           Assert.Equal(before = "C", p.RadioButton3.Checked)
@@ -239,8 +246,10 @@ Public Class DeviceSettingsTests
             Assert.Equal(now, Dev().ValveMode)
             Assert.Equal("VM: " & now, form.ToolStripStatusLabel15.Text)
             OnPage("General Settings", Sub() Assert.Equal(now = "C", p.RadioButton3.Checked))
+            Assert.Equal("MD", Device("m,s"))
         Finally
             If before <> "" Then Send("v," & before)
+            Send("m," & Mid(refMode, 2))
         End Try
     End Sub
 

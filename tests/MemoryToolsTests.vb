@@ -200,24 +200,29 @@ Public Class MemoryToolsTests
     End Sub
 
     <Fact>
-    Public Sub ImportMarksAFileWithAnUnreadableRowRed()
+    Public Sub ImportMarksAnUnreadableRowRedAndCancelStopsTheUpload()
         Dim form = Program()
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "belratra-bad-" & Guid.NewGuid().ToString("N") & ".epr")
-        IO.File.WriteAllLines(path, Enumerable.Range(0, 99).Select(Function(i) If(i = 98, "no delimiter", i & vbTab & "0")))
+        IO.File.WriteAllLines(path, Enumerable.Range(0, 99).Select(Function(i) If(i = 50, "no delimiter", i & vbTab & "0")))
+        Dim import As CF_Import = Nothing
         Try
             AnswerMessageBox(DialogResult.OK)
             WhenShown(Of CF_Import)(Sub(d)
+                                        import = d
                                         Try
                                             AnswerFileDialog(path)
                                             d.Button3.PerformClick()
+                                            ' The rows after the unreadable one are read with their tabs.
                                             Assert.Equal("Read Errors: 1", d.lblError.Text)
-                                            Assert.Equal("134" & vbTab & "ERROR", d.TextBox1.Lines(98))
+                                            Assert.Equal({"50" & vbTab & "ERROR", "51" & vbTab & "0"}, d.TextBox1.Lines.Skip(50).Take(2).ToArray())
                                             Assert.Equal(Drawing.Color.Red, d.TextBox1.ForeColor)
+                                            d.Button1.PerformClick()
                                         Finally
                                             d.Button2.PerformClick()
                                         End Try
                                     End Sub)
             form.ImportToolStripMenuItem.PerformClick()
+            Assert.False(import.Timer1.Enabled)
         Finally
             IO.File.Delete(path)
         End Try
