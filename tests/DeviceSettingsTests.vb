@@ -224,24 +224,28 @@ Public Class DeviceSettingsTests
     End Sub
 
     <Fact>
-    Public Sub GeneralSettingValveModeIsSetAndShownAgain()
+    Public Sub GeneralSettingValveModeAndSetPointAreSetAndShownAgain()
         Dim form = Program()
         Dim p = FUC_Panel.GetInstance()
         Dim before As String = ""
         OpenPort()
         Dim refMode As String = Device("m,s")
+        Dim setPoint As String = Device("s")
         Try
             ' Showing a record's mode on the page leaves the device's mode alone, even when the
             ' record is out of date with the device.
-            Send("m,d")
+            Send("m,d", "s,20")
             ComPorts.allGiDevices(Program().CurDevInd).SetRefMode = "A"
             OnPage("General Settings", Sub()
                                           before = Dev().ValveMode
                                           Assert.Equal(before = "C", p.RadioButton3.Checked)
                                           Assert.Equal(before = "A", p.RadioButton4.Checked)
                                           If before = "C" Then p.RadioButton5.Checked = True Else p.RadioButton3.Checked = True
+                                          ' A cleared set point box reads as 0, as the page checks it.
+                                          p.TextBox3P.Text = ""
                                           Press(p.ExececuteMethodButton)
                                       End Sub)
+            Assert.Equal("0.0", Dev().SavedSetPoint)
             Dim now As String = If(before = "C", "O", "C")
             Assert.Equal(now, Dev().ValveMode)
             Assert.Equal("VM: " & now, form.ToolStripStatusLabel15.Text)
@@ -249,7 +253,7 @@ Public Class DeviceSettingsTests
             Assert.Equal("MD", Device("m,s"))
         Finally
             If before <> "" Then Send("v," & before)
-            Send("m," & Mid(refMode, 2))
+            Send("m," & Mid(refMode, 2), "s," & Mid(setPoint, 2))
         End Try
     End Sub
 
