@@ -39,8 +39,8 @@ Partial Public Class ComPorts
                 If myCommandInfo.NumOfArg = 1 Then
 
                     ' The reply reads "PAS:" then mode, low limit, high limit, delay and latch,
-                    ' separated by commas. ArgCounter counts each field that is followed by a
-                    ' comma.
+                    ' separated by commas. ArgCounter counts each field stored, so a complete
+                    ' reply gives five.
                     ArgId = 5
                     Loc = InStr(Reply, delimiter)
                     If Loc > 0 Then
