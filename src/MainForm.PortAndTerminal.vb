@@ -155,7 +155,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Show makes the form visible before the start-up steps below run.
         Show()
         btnPILogControl.Visible = False

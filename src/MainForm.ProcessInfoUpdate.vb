@@ -628,11 +628,11 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
-        OpenPIdataLofFile()
+        OpenPIdataLogFile()
 
 
     End Sub
-    Private Sub OpenPIdataLofFile()
+    Private Sub OpenPIdataLogFile()
 
         Dim FileSavedName As String
         Dim numL, cc As Integer
@@ -838,7 +838,7 @@ Partial Public Class MainForm
 
 
     Private Sub OpenToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenToolStripButton.Click
-        OpenPIdataLofFile()
+        OpenPIdataLogFile()
     End Sub
 
     Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click

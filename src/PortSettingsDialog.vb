@@ -27,7 +27,7 @@ Public Class PortSettingsDialog
         cmbHandshaking.SelectedIndex = 0
         cmbInterfaceType.Items.AddRange(New Object() {"RS-232", "RS-485"})
         cmbInterfaceType.SelectedIndex = 0
-        ' Form1_Load tests ComPorts.comPortExists right after creating this dialog.
+        ' MainForm_Load tests ComPorts.comPortExists right after creating this dialog.
         DisplayComPorts()
     End Sub
 

@@ -9,7 +9,7 @@ Public Class StartTests
         Dim form As MainForm = Program()
         Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Assert.Same(form, GetType(BelraTra.My.MyApplication).GetProperty("MainForm", flags).GetValue(App))
-        ' The last steps of Form1_Load: the clock and the transmit queue run, the port settings
+        ' The last steps of MainForm_Load: the clock and the transmit queue run, the port settings
         ' dialog exists.
         Assert.True(form.tmrRealTime.Enabled)
         Assert.True(form.tmrTxQueue.Enabled)
