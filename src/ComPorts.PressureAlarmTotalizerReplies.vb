@@ -18,21 +18,19 @@ Partial Public Class ComPorts
         Dim tmpData As String
         Dim argStr As String           ' Holds the string for arguments
         Dim ArgId As Integer           ' Indecates the argument index
-        Dim paReply As Boolean
         Dim Loc As Integer
         Dim delimiter As String
         Dim ArgCounter As Integer
-        Dim Converter As Double
-        Dim bControlPanel As Boolean
+        Dim limitPsi As Double
+        Dim presAlarmPanelClosed As Boolean
         ' The cases other than "s" update the device record without setting this result, so they
         ' return False.
         Process_PA_Message = False
         delimiter = ":"
-        bControlPanel = False
 
-        ' True when PresAlarmPanel has no instance, so every "Not bControlPanel" branch below runs
-        ' only while the panel is open.
-        bControlPanel = (PresAlarmPanel.panelInstance Is Nothing)
+        ' True when PresAlarmPanel has no instance, so every "Not presAlarmPanelClosed" branch below
+        ' runs only while the panel is open.
+        presAlarmPanelClosed = (PresAlarmPanel.panelInstance Is Nothing)
         Select Case myCommandInfo.Arguments(0)           ' Switch by argument at position 0
 
             Case "s"                              ' Sets presure alarm
@@ -54,7 +52,7 @@ Partial Public Class ComPorts
                                 ' The mode is stored exactly as returned. The panel radio button
                                 ' is checked only for "E"; any other value unchecks it.
                                 allGiDevices(MainForm.CurDevInd).PresAlarmMode = tmpData
-                                If Not bControlPanel Then
+                                If Not presAlarmPanelClosed Then
                                     If tmpData = "E" Then
                                         PresAlarmPanel.GetInstance.RadioButton1.Checked = True
                                     Else
@@ -70,13 +68,13 @@ Partial Public Class ComPorts
                                     ' 6894.757 is the number of pascals in one psi, so dividing by
                                     ' it turns the field into psi; e.g. 68947.57 gives 10 and
                                     ' 3447.3785 gives 0.5.
-                                    Converter = Val(tmpData) / 6894.757
+                                    limitPsi = Val(tmpData) / 6894.757
                                     ' The "####.###" pattern rounds to three decimals and prints
                                     ' no leading zero, so 0.5 is stored and shown as ".5" and 1000
                                     ' / 6894.757 as ".145".
-                                    allGiDevices(MainForm.CurDevInd).LowPresAlarmLimit = Format(Converter, "####.###")
-                                    If Not bControlPanel Then
-                                        PresAlarmPanel.GetInstance.txtAlarmLPL.Text = Format(Converter, "####.###")
+                                    allGiDevices(MainForm.CurDevInd).LowPresAlarmLimit = Format(limitPsi, "####.###")
+                                    If Not presAlarmPanelClosed Then
+                                        PresAlarmPanel.GetInstance.txtAlarmLPL.Text = Format(limitPsi, "####.###")
                                     End If
 
 
@@ -85,10 +83,10 @@ Partial Public Class ComPorts
                                     Loc = InStr(argStr, delimiter)
                                     If Loc > 0 Then
                                         tmpData = Left(argStr, Loc - 1)
-                                        Converter = Val(tmpData) / 6894.757
-                                        allGiDevices(MainForm.CurDevInd).HighPresAlarmLimit = Format(Converter, "####.###")
-                                        If Not bControlPanel Then
-                                            PresAlarmPanel.GetInstance.txtAlarmHPL.Text = Format(Converter, "####.###")
+                                        limitPsi = Val(tmpData) / 6894.757
+                                        allGiDevices(MainForm.CurDevInd).HighPresAlarmLimit = Format(limitPsi, "####.###")
+                                        If Not presAlarmPanelClosed Then
+                                            PresAlarmPanel.GetInstance.txtAlarmHPL.Text = Format(limitPsi, "####.###")
                                         End If
                                         argStr = Mid(argStr, Loc + 1)
                                         ArgCounter = ArgCounter + 1
@@ -100,7 +98,7 @@ Partial Public Class ComPorts
                                             If Len(argStr) > 0 Then
                                                 tmpData = Left(argStr, Loc - 1)
                                                 allGiDevices(MainForm.CurDevInd).PresAlarmDelay = tmpData
-                                                If Not bControlPanel Then
+                                                If Not presAlarmPanelClosed Then
                                                     PresAlarmPanel.GetInstance.NumericUpDown1.Value = Val(tmpData)
                                                 End If
 
@@ -113,10 +111,10 @@ Partial Public Class ComPorts
                                                     tmpData = argStr                        ' Latch argument
                                                     If Val(tmpData) = 1 Then
                                                         allGiDevices(MainForm.CurDevInd).PresAlarmLatch = True
-                                                        If Not bControlPanel Then PresAlarmPanel.GetInstance.CheckBox3.Checked = True
+                                                        If Not presAlarmPanelClosed Then PresAlarmPanel.GetInstance.CheckBox3.Checked = True
                                                     Else
                                                         allGiDevices(MainForm.CurDevInd).PresAlarmLatch = False
-                                                        If Not bControlPanel Then PresAlarmPanel.GetInstance.CheckBox3.Checked = False
+                                                        If Not presAlarmPanelClosed Then PresAlarmPanel.GetInstance.CheckBox3.Checked = False
                                                     End If
                                                     ArgCounter = ArgCounter + 1
                                                 Else
@@ -152,8 +150,7 @@ Partial Public Class ComPorts
                         Exit Function
                     End If
 
-                    paReply = (ArgCounter = ArgId)
-                    If paReply Then
+                    If ArgCounter = ArgId Then
                         Process_PA_Message = True
                     End If
                 End If
@@ -254,11 +251,11 @@ Partial Public Class ComPorts
                         ' The limit that gets written depends on the reply prefix, not on whether
                         ' the command was "h" or "l". An empty value converts to 0.
                         If tmpData = "PAH" Then
-                            Converter = Val(argStr) / 6894.757
-                            allGiDevices(MainForm.CurDevInd).HighPresAlarmLimit = Format(Converter, "####.###")
+                            limitPsi = Val(argStr) / 6894.757
+                            allGiDevices(MainForm.CurDevInd).HighPresAlarmLimit = Format(limitPsi, "####.###")
                         ElseIf tmpData = "PAL" Then
-                            Converter = Val(argStr) / 6894.757
-                            allGiDevices(MainForm.CurDevInd).LowPresAlarmLimit = Format(Converter, "####.###")
+                            limitPsi = Val(argStr) / 6894.757
+                            allGiDevices(MainForm.CurDevInd).LowPresAlarmLimit = Format(limitPsi, "####.###")
                         Else
                             Console.WriteLine("Command is not: PA,H or PA,L")
                             Exit Function
@@ -282,8 +279,6 @@ Partial Public Class ComPorts
                             argStr = Mid(Reply, Loc + 1)
 
                             If Len(argStr) > 0 Then
-                                If argStr = "N" Or argStr = "L" Or argStr = "H" Or argStr = "D" Then
-                                End If
 
                             Else
                                 Console.WriteLine("Argument#1 is missing")
@@ -318,17 +313,13 @@ Partial Public Class ComPorts
         Dim Loc As Integer
         Dim delimiter As String
         Dim ArgCounter As Integer
-        Dim bControlPanel As Boolean
-        Dim bT1ControlPanel As Boolean
+        Dim total1PanelClosed As Boolean
 
         Process_T_Message = False
         delimiter = ":"
-        bControlPanel = False
-        bT1ControlPanel = False
 
-        ' Both flags are True when the panel has no instance, that is, when it is not shown.
-        bT1ControlPanel = (Total1Panel.panelInstance Is Nothing)        ' Check if control panel is shown
-        bControlPanel = (Total2Panel.panelInstance Is Nothing)        ' Check if control panel is shown
+        ' True when the panel has no instance, that is, when it is not shown.
+        total1PanelClosed = (Total1Panel.panelInstance Is Nothing)        ' Check if control panel is shown
         i = Val(myCommandInfo.Arguments(0))
         Select Case myCommandInfo.Arguments(0)
 
@@ -454,7 +445,7 @@ Partial Public Class ComPorts
                         ' The reading is stored as the text the device returned, with no numeric
                         ' conversion.
                         allPiDevices(MainForm.CurDevInd).Total1Reading = Reply
-                        If Not bT1ControlPanel Then
+                        If Not total1PanelClosed Then
                             ' Make sure that the Control Panel is shown
                             Total1Panel.GetInstance.lblToalReading.Text = Reply
                         End If
@@ -513,7 +504,6 @@ Partial Public Class ComPorts
                                     Dim c As Integer
                                     Dim r As Integer
                                     Dim defColor As Color
-                                    Dim locPoint As Drawing.Point
                                     'Restore color of all DevNum
                                     defColor = MainForm.TagName(0).BackColor                                   'Saving background color
                                     For r = 0 To MainForm.TableLayoutPanel1.RowCount - 1
@@ -524,10 +514,9 @@ Partial Public Class ComPorts
                                     MainForm.DeviceNum(MainForm.AllDev).BackColor = Color.Blue           ' Blue color indicates current device
                                     MainForm.DeviceNum(MainForm.AllDev).ForeColor = Color.White          ' White foreground
 
-                                    locPoint = MainForm.TableLayoutPanel1.Location
                                     ' The log button sits 14 pixels below the table's bottom edge;
                                     ' e.g. a table at Y 40 with height 200 puts it at Y 254.
-                                    c = locPoint.Y + MainForm.TableLayoutPanel1.Height + 14
+                                    c = MainForm.TableLayoutPanel1.Location.Y + MainForm.TableLayoutPanel1.Height + 14
                                     MainForm.btnPILogControl.Location = New Point(14, c)
                                     ' Clears the error count of the device that just replied,
                                     ' before CurDevInd moves on to the next device.
@@ -573,7 +562,7 @@ Partial Public Class ComPorts
                     If Reply = "TZ" Then
                         ArgCounter = ArgCounter + 1
                         allPiDevices(MainForm.CurDevInd).Total1Reading = "0.0"
-                        If Not bT1ControlPanel Then
+                        If Not total1PanelClosed Then
                             Total1Panel.GetInstance.lblToalReading.Text = "0.0"
                         End If
                     Else

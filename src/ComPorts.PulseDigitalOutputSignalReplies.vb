@@ -3,20 +3,18 @@ Imports System.IO.Ports
 Partial Public Class ComPorts
 
     Friend Function Process_P_Message(ByVal Reply As String) As Boolean
-        Dim K As Integer
         Dim PtrComma As Integer, PtrColon As Integer
-        Dim OnPage As Boolean
+        Dim panelClosed As Boolean
         Dim ch2 As String
         Dim CorrectMsg As Boolean = False
         Dim Delimiter As String = ":"
         Dim ParsedString As String
         Dim I As Integer
         Dim NumExpected As Integer
-        OnPage = False
 
-        ' OnPage is True when no PulseOutput panel exists, so panel controls are touched only when
-        ' OnPage is False; device values are stored either way.
-        OnPage = (PulseOutput.panelInstance Is Nothing)
+        ' panelClosed is True when no PulseOutput panel exists, so panel controls are touched only
+        ' when panelClosed is False; device values are stored either way.
+        panelClosed = (PulseOutput.panelInstance Is Nothing)
 
         Select Case myCommandInfo.Arguments(0)
 
@@ -28,8 +26,7 @@ Partial Public Class ComPorts
                     NumExpected = 4
                     PtrColon = InStr(Reply, Delimiter)
                     If PtrColon > 0 Then ' the delimiter is found
-                        K = PtrColon - 1
-                        ch2 = Left(Reply, K)
+                        ch2 = Left(Reply, PtrColon - 1)
 
                         If (ch2 = "PS") Then
 
@@ -41,11 +38,10 @@ Partial Public Class ComPorts
                             Delimiter = ","
                             PtrComma = InStr(ParsedString, Delimiter) ' after Comma
                             If PtrComma > 0 Then
-                                K = PtrComma - 1
-                                ch2 = Left(ParsedString, K)
+                                ch2 = Left(ParsedString, PtrComma - 1)
                                 allGiDevices(MainForm.CurDevInd).POMode = ch2
 
-                                If (OnPage = False) Then
+                                If (panelClosed = False) Then
                                     ' Only "E" checks the radio button; any other mode text clears
                                     ' it.
                                     If (ch2 = "E") Then
@@ -60,23 +56,20 @@ Partial Public Class ComPorts
                                 I += 1
                                 PtrComma = InStr(ParsedString, Delimiter) ' after Comma
                                 If PtrComma > 0 Then
-                                    K = PtrComma - 1
-                                    ch2 = Left(ParsedString, K)
+                                    ch2 = Left(ParsedString, PtrComma - 1)
                                     allGiDevices(MainForm.CurDevInd).POStartFlow = ch2
-                                    If (OnPage = False) Then PulseOutput.GetInstance.txtStartFlow.Text = ch2
+                                    If (panelClosed = False) Then PulseOutput.GetInstance.txtStartFlow.Text = ch2
                                     ParsedString = Mid(ParsedString, PtrComma + 1)
                                     I += 1
                                     PtrComma = InStr(ParsedString, Delimiter) ' after Comma
 
                                     If PtrComma > 0 Then
 
-                                        K = PtrComma - 1
-
-                                        ch2 = Left(ParsedString, K)
+                                        ch2 = Left(ParsedString, PtrComma - 1)
 
                                         allGiDevices(MainForm.CurDevInd).POUnitPerPulse = ch2
 
-                                        If (OnPage = False) Then
+                                        If (panelClosed = False) Then
 
                                             ' On this panel txtAlarmHFL shows the unit-per-pulse
                                             ' value.
@@ -86,7 +79,7 @@ Partial Public Class ComPorts
 
                                             t = allGiDevices(MainForm.CurDevInd).VolFlowUnits
 
-                                            Dim ptr As Integer, VFU As String
+                                            Dim ptr As Integer
 
                                             ' Takes the volume part of the flow unit, e.g. "L/min"
                                             ' gives "L/pulse"; a unit without "/" falls back to
@@ -94,9 +87,7 @@ Partial Public Class ComPorts
                                             ptr = InStr(t, "/")
 
                                             If (ptr > 0) Then
-                                                VFU = Left(t, ptr - 1)
-
-                                                PulseOutput.GetInstance.lblHFU.Text = VFU + "/pulse"
+                                                PulseOutput.GetInstance.lblHFU.Text = Left(t, ptr - 1) + "/pulse"
 
                                             Else
 
@@ -116,7 +107,7 @@ Partial Public Class ComPorts
 
                                             allGiDevices(MainForm.CurDevInd).POActiveTime = ch2
 
-                                            If (OnPage = False) Then
+                                            If (panelClosed = False) Then
 
                                                 ' On this panel txtAlarmLFL shows the active time.
                                                 PulseOutput.GetInstance.txtAlarmLFL.Text = ch2
@@ -162,13 +153,12 @@ Partial Public Class ComPorts
                     NumExpected = 1
                     PtrColon = InStr(Reply, Delimiter)
                     If PtrColon > 0 Then ' the delimiter is found
-                        K = PtrColon - 1
-                        ch2 = Left(Reply, K)
+                        ch2 = Left(Reply, PtrColon - 1)
                         If (ch2 = "PQ") Then
 
                             ParsedString = Mid(Reply, PtrColon + 1)
                             If (Len(ParsedString) > 0) Then
-                                If (OnPage = False) Then
+                                If (panelClosed = False) Then
                                     PulseOutput.GetInstance.lblPoutQueue.Text = ParsedString
                                     I += 1
                                 End If
@@ -197,8 +187,7 @@ Partial Public Class ComPorts
                     NumExpected = 1
                     PtrColon = InStr(Reply, Delimiter)
                     If PtrColon > 0 Then ' the delimiter is found
-                        K = PtrColon - 1
-                        ch2 = Left(Reply, K)
+                        ch2 = Left(Reply, PtrColon - 1)
                         If (ch2 = "PU") Then
                             ParsedString = Mid(Reply, PtrColon + 1)
 
@@ -231,8 +220,7 @@ Partial Public Class ComPorts
                     NumExpected = 1
                     PtrColon = InStr(Reply, Delimiter)
                     If PtrColon > 0 Then ' the delimiter is found
-                        K = PtrColon - 1
-                        ch2 = Left(Reply, K)
+                        ch2 = Left(Reply, PtrColon - 1)
                         If (ch2 = "P") Then
                             ParsedString = Mid(Reply, PtrColon + 1)
                             If (Len(ParsedString) > 0) Then
@@ -260,8 +248,7 @@ Partial Public Class ComPorts
                     NumExpected = 1
                     PtrColon = InStr(Reply, Delimiter)
                     If PtrColon > 0 Then ' the delimiter is found
-                        K = PtrColon - 1
-                        ch2 = Left(Reply, K)
+                        ch2 = Left(Reply, PtrColon - 1)
                         If (ch2 = "PT") Then
                             ParsedString = Mid(Reply, PtrColon + 1)
 
@@ -294,9 +281,7 @@ Partial Public Class ComPorts
 
                     If PtrColon > 0 Then ' the delimiter is found
 
-                        K = PtrColon - 1
-
-                        ch2 = Left(Reply, K)
+                        ch2 = Left(Reply, PtrColon - 1)
                         If (ch2 = "PF") Then
 
                             ParsedString = Mid(Reply, PtrColon + 1)
@@ -343,8 +328,8 @@ Partial Public Class ComPorts
 
     ''' <summary>
     ''' Converts a value given as a fraction of full scale to display units. With unit index 0 it
-    ''' gives percent: "0.5" becomes 50. Otherwise it is value × FullScaleFlow × myDblArray(index),
-    ''' e.g. 0.5 × 200 × the factor for that unit.
+    ''' gives percent: "0.5" becomes 50. Otherwise it is value × FullScaleFlow ×
+    ''' VolFlowUnitFactors(index), e.g. 0.5 × 200 × the factor for that unit.
     ''' </summary>
     Private Function PFStoENG(ByVal PFS_Value As String) As Double
         Dim PFS_Decim As Double
@@ -360,8 +345,7 @@ Partial Public Class ComPorts
             ' Assigning the Double from Val to an Integer rounds it, so a fractional index selects
             ' the nearest entry.
             VolUnit = Val(allGiDevices(MainForm.CurDevInd).VolFlowEUindex)
-            Dim Y = Val(PFS_Value) * Val(allGiDevices(MainForm.CurDevInd).FullScaleFlow) * myDblArray(VolUnit)
-            PFS_Decim = Y
+            PFS_Decim = Val(PFS_Value) * Val(allGiDevices(MainForm.CurDevInd).FullScaleFlow) * VolFlowUnitFactors(VolUnit)
 
         End If
 
@@ -374,26 +358,24 @@ Partial Public Class ComPorts
     ''' </summary>
     Friend Function Process_R_Message(ByVal Reply As String) As Boolean
 
-        Dim K As Integer
         Dim PtrColon As Integer
         Dim CorrectMsg As Boolean = False
         Dim Delimiter As String = ":"
         Dim ch2, ch3 As String
         Dim I As Integer
         Dim NumExpected As Integer
-        Dim OptOpt As Integer
+        Dim outputNumber As Integer
         Dim VarStatus As String
         Dim findStatus As String
-        Dim OnPage As Boolean
+        Dim panelClosed As Boolean
 
-        OnPage = False
         ' True when no OptOutPanel exists; the combo boxes are updated only when it is False.
-        OnPage = (OptOutPanel.panelInstance Is Nothing)
+        panelClosed = (OptOutPanel.panelInstance Is Nothing)
 
         ' Val reads only the leading number, so any text that does not start with 1 or 2 is
         ' rejected below.
-        OptOpt = Val(myCommandInfo.Arguments(0))
-        If (OptOpt = 1) Or (OptOpt = 2) Then   '1st argument
+        outputNumber = Val(myCommandInfo.Arguments(0))
+        If (outputNumber = 1) Or (outputNumber = 2) Then   '1st argument
             ch3 = myCommandInfo.Arguments(1)
 
             If (ch3 = "s") OrElse (ch3 = "S") Then  'for Receive
@@ -421,16 +403,16 @@ Partial Public Class ComPorts
                             Case Else
                                 VarStatus = "Disabled"
                         End Select
-                        If OptOpt = 1 Then
+                        If outputNumber = 1 Then
                             allGiDevices(MainForm.CurDevInd).DigOptOut1 = findStatus
-                            If Not OnPage Then
+                            If Not panelClosed Then
                                 ' The text must equal an entry in the combo box list to be
                                 ' selected.
                                 OptOutPanel.GetInstance().cmbOptOut1.SelectedItem = VarStatus
                             End If
                         Else
                             allGiDevices(MainForm.CurDevInd).DigOptOut2 = findStatus
-                            If Not OnPage Then
+                            If Not panelClosed Then
                                 OptOutPanel.GetInstance().cmbOptOut2.SelectedItem = VarStatus
                             End If
                         End If
@@ -458,7 +440,7 @@ Partial Public Class ComPorts
                         ' A set reply stores the code as received, without mapping, and does not
                         ' refresh the panel.
                         If (Len(VarStatus) > 0) Then
-                            If OptOpt = 1 Then
+                            If outputNumber = 1 Then
                                 allGiDevices(MainForm.CurDevInd).DigOptOut1 = VarStatus
                             Else
                                 allGiDevices(MainForm.CurDevInd).DigOptOut2 = VarStatus
@@ -479,7 +461,7 @@ Partial Public Class ComPorts
                 End If
             End If
         Else
-            Console.WriteLine("Wrong value of argument #0: " + CStr(OptOpt))
+            Console.WriteLine("Wrong value of argument #0: " + CStr(outputNumber))
             Return CorrectMsg
         End If
 
@@ -496,20 +478,18 @@ Partial Public Class ComPorts
     ''' range checks run only then.
     ''' </summary>
     Friend Function Process_SC_Message(ByVal Reply As String) As Boolean
-        Dim str2 As Integer
-        Dim K As Integer
+        Dim modeIndex As Integer
         Dim PtrComma As Integer, PtrColon As Integer
-        Dim OnPage As Boolean
+        Dim panelClosed As Boolean
         Dim ch2 As String
         Dim CorrectMsg As Boolean = False
         Dim Delimiter As String = ":"
         Dim ParsedString As String
         Dim I As Integer
         Dim NumExpected As Integer
-        OnPage = False
 
         ' True when no PWM_DSP_Panel exists.
-        OnPage = (PWM_DSP_Panel.panelInstance Is Nothing)
+        panelClosed = (PWM_DSP_Panel.panelInstance Is Nothing)
         Select Case myCommandInfo.Arguments(0)
             Case "f"
 
@@ -521,9 +501,7 @@ Partial Public Class ComPorts
 
                 If PtrColon > 0 Then ' the delimiter is found
 
-                    K = PtrColon - 1
-
-                    ch2 = Left(Reply, K)
+                    ch2 = Left(Reply, PtrColon - 1)
 
                     If (ch2 = "SCF") Then
 
@@ -535,9 +513,7 @@ Partial Public Class ComPorts
 
                         If PtrComma > 0 Then
 
-                            K = PtrComma - 1
-
-                            ch2 = Left(ParsedString, K)
+                            ch2 = Left(ParsedString, PtrComma - 1)
 
                             ' The field is stored before its range check, so a rejected value
                             ' stays stored for the device while False is returned.
@@ -545,7 +521,7 @@ Partial Public Class ComPorts
 
                             If (myCommandInfo.NumOfArg = 1) Then
 
-                                If (OnPage = False) Then
+                                If (panelClosed = False) Then
 
                                     ' Keeps the value passed to the control between 1 and 32;
                                     ' NumericUpDown throws when Value falls outside its Minimum
@@ -570,15 +546,13 @@ Partial Public Class ComPorts
 
                             If PtrComma > 0 Then
 
-                                K = PtrComma - 1
-
-                                ch2 = Left(ParsedString, K)
+                                ch2 = Left(ParsedString, PtrComma - 1)
 
                                 allGiDevices(MainForm.CurDevInd).PWM_NRF_TimeLimit = ch2
 
                                 If (myCommandInfo.NumOfArg = 1) Then
 
-                                    If (OnPage = False) Then
+                                    If (panelClosed = False) Then
 
                                         If (Val(ch2) <= 199) And Val(ch2) >= 0 Then
 
@@ -599,15 +573,13 @@ Partial Public Class ComPorts
 
                                 I += 1
 
-                                PtrComma = InStr(ParsedString, Delimiter) ' after Comma
-
                                 If (Len(ch2) > 0) Then
 
                                     allGiDevices(MainForm.CurDevInd).PWM_NRF_ErrorLimit = ch2
 
                                     If (myCommandInfo.NumOfArg = 1) Then
 
-                                        If (OnPage = False) Then
+                                        If (panelClosed = False) Then
 
                                             ' The upper bound is exclusive: 9.99 passes, 10 is
                                             ' rejected.
@@ -657,9 +629,7 @@ Partial Public Class ComPorts
 
                 If PtrColon > 0 Then ' the delimiter is found
 
-                    K = PtrColon - 1
-
-                    ch2 = Left(Reply, K)
+                    ch2 = Left(Reply, PtrColon - 1)
 
                     If (ch2 = "SCM") Then
 
@@ -675,23 +645,23 @@ Partial Public Class ComPorts
 
                                 If (myCommandInfo.NumOfArg = 1) Then
 
-                                    If (OnPage = False) Then
+                                    If (panelClosed = False) Then
 
                                         If (ParsedString = "N") Then
 
-                                            str2 = 0
+                                            modeIndex = 0
 
                                         ElseIf (ParsedString = "F") Then
 
-                                            str2 = 1
+                                            modeIndex = 1
 
                                         Else
 
-                                            str2 = 2
+                                            modeIndex = 2
 
                                         End If
 
-                                        PWM_DSP_Panel.GetInstance().ComboBox1.SelectedIndex = str2
+                                        PWM_DSP_Panel.GetInstance().ComboBox1.SelectedIndex = modeIndex
 
                                     End If
                                 End If
@@ -725,9 +695,7 @@ Partial Public Class ComPorts
 
                 If PtrColon > 0 Then ' the delimiter is found
 
-                    K = PtrColon - 1
-
-                    ch2 = Left(Reply, K)
+                    ch2 = Left(Reply, PtrColon - 1)
 
                     If (ch2 = "SCD") Then
 
@@ -743,7 +711,7 @@ Partial Public Class ComPorts
 
                                 If (myCommandInfo.NumOfArg = 1) Then
 
-                                    If (OnPage = False) Then
+                                    If (panelClosed = False) Then
 
                                         ' CInt rounds half to even, so "12.5" shows as 12 while
                                         ' the stored text stays "12.5".
@@ -782,9 +750,7 @@ Partial Public Class ComPorts
 
                 If PtrColon > 0 Then ' the delimiter is found
 
-                    K = PtrColon - 1
-
-                    ch2 = Left(Reply, K)
+                    ch2 = Left(Reply, PtrColon - 1)
 
                     If (ch2 = "SCL") Then
 
@@ -799,7 +765,7 @@ Partial Public Class ComPorts
                                 allGiDevices(MainForm.CurDevInd).PWM_FlowLinearizer = ParsedString
 
                                 If (myCommandInfo.NumOfArg = 1) Then
-                                    If (OnPage = False) Then
+                                    If (panelClosed = False) Then
                                         If (ParsedString = "E") Then
                                             PWM_DSP_Panel.GetInstance.RadioButton1.Checked = True
                                         Else

@@ -3,7 +3,7 @@ Partial Public Class ComPorts
     Friend Function Process_S_Message(Reply As String) As Boolean
         Dim ArgOK As Boolean
         Dim ArgCounter, TotalArg, NumOfParameters As Integer
-        Dim ArgNum, ErrMsg, SP_Value As String
+        Dim ArgNum, SP_Value As String
         Dim MessageComplete As Boolean = False
 
         TotalArg = 1
@@ -99,18 +99,15 @@ Partial Public Class ComPorts
     End Function
 
     Friend Function Process_MR_Message(Reply As String) As Boolean
-        Dim ArgCounter, TotalArg, NumOfParameters As Integer
         Dim ChoosenArg As String
         Dim index As Integer
         Dim MessageComplete As Boolean = False
 
-        Dim tmpName As String
         Dim tmpValue As Double
-        Dim notUsed1, notUsed2, notUsed3, notUsed4 As Boolean
+        Dim notUsed1, notUsed2, findDirPanelClosed As Boolean
         notUsed1 = False
         notUsed2 = False
-        notUsed3 = False
-        notUsed4 = False
+        findDirPanelClosed = False
 
 
         'Put here code to save answer (s) in EE Config Report pane
@@ -208,8 +205,7 @@ Partial Public Class ComPorts
             'Case to read single parameter
             notUsed1 = (CopyFilePanel.panelInstance Is Nothing)      'CSV Report panel is closed?
             notUsed2 = (GasTablePanel.panelInstance Is Nothing)
-            notUsed3 = (FindDirectoriesPanel.panelInstance Is Nothing)
-            notUsed4 = (FUC_Panel.panelInstance Is Nothing)
+            findDirPanelClosed = (FindDirectoriesPanel.panelInstance Is Nothing)
 
             ChoosenArg = myCommandInfo.Arguments(0)
             Select Case ChoosenArg
@@ -259,7 +255,7 @@ Partial Public Class ComPorts
                 Case "26"
                     If Len(Reply) > 0 Then
                         allGiDevices(MainForm.CurDevInd).UDUnitKfactor = Reply
-                        If Not notUsed3 Then FindDirectoriesPanel.GetInstance.txtUDUfactor.Text = allGiDevices(MainForm.CurDevInd).UDUnitKfactor
+                        If Not findDirPanelClosed Then FindDirectoriesPanel.GetInstance.txtUDUfactor.Text = allGiDevices(MainForm.CurDevInd).UDUnitKfactor
                     Else
                         Console.WriteLine("Data not valid: " + Reply)
                     End If
@@ -269,21 +265,21 @@ Partial Public Class ComPorts
                 Case "27"
                     If Len(Reply) > 0 Then
                         allGiDevices(MainForm.CurDevInd).UDUnitTimeBase = Reply
-                        If Not notUsed3 Then
-                            Dim str As String = "Minute"
+                        If Not findDirPanelClosed Then
+                            Dim timeBaseName As String = "Minute"
                             tmpValue = Val(Reply)
                             ' Only 1, 60, 3600 and 86400 seconds map to a name, and any other
                             ' value leaves "Minute" shown. Val reads "60.0" as 60.
                             If tmpValue = 1 Then
-                                str = "Second"
+                                timeBaseName = "Second"
                             ElseIf tmpValue = 60 Then
-                                str = "Minute"
+                                timeBaseName = "Minute"
                             ElseIf tmpValue = 3600 Then
-                                str = "Hour"
+                                timeBaseName = "Hour"
                             ElseIf tmpValue = 86400 Then
-                                str = "Day"
+                                timeBaseName = "Day"
                             End If
-                            FindDirectoriesPanel.GetInstance.cmbTimeBase.SelectedItem = str
+                            FindDirectoriesPanel.GetInstance.cmbTimeBase.SelectedItem = timeBaseName
                         End If
                     Else
                         Console.WriteLine("Data not valid: " + Reply)
@@ -294,8 +290,6 @@ Partial Public Class ComPorts
                 Case "28"
                     If Len(Reply) > 0 Then
                         allGiDevices(MainForm.CurDevInd).UDUnitUseDensity = Reply
-                        If Not notUsed3 Then
-                        End If
                     Else
                         Console.WriteLine("Data not valid: " + Reply)
                     End If
@@ -432,37 +426,36 @@ Partial Public Class ComPorts
 
     Friend Function Process_FC_Message(Reply As String) As Boolean
         Dim ArgCounter, TotalArg, NumOfParameters As Integer
-        Dim ArgNum, Cmd, ErrMsg As String
-        Dim ColumnIndex As Integer
-        Dim notUsed As Boolean
-        Dim smallStr As String
+        Dim Cmd, fcValue As String
+        Dim colonIndex As Integer
+        Dim findDirPanelClosed As Boolean
+        Dim delimiter As String
         Dim MessageComplete As Boolean = False
 
-        smallStr = ":"
-        notUsed = False
+        delimiter = ":"
         TotalArg = 1
         NumOfParameters = TotalArg
 
         'Check the validity of the response
         '----------------------------------
-        notUsed = (FindDirectoriesPanel.panelInstance Is Nothing)      'FindDirectories panel is closed?
+        findDirPanelClosed = (FindDirectoriesPanel.panelInstance Is Nothing)      'FindDirectories panel is closed?
         ' InStr gives the 1-based position of the first ':', so "FC:STD" gives 3, a command of
         ' "FC" and a value of "STD". Any later colons stay in the value.
-        ColumnIndex = InStr(Reply, smallStr)
-        If ColumnIndex > 0 Then
+        colonIndex = InStr(Reply, delimiter)
+        If colonIndex > 0 Then
             'get the command name
-            Cmd = Left(Reply, ColumnIndex - 1)
+            Cmd = Left(Reply, colonIndex - 1)
             ' A reply that starts with ':' gives an empty command name and is rejected here.
             If Cmd = "FC" Then
                 'Extract data fields from message received
-                ErrMsg = Mid(Reply, ColumnIndex + 1)          'Error Msg
-                If Len(ErrMsg) > 0 Then
-                    allGiDevices(MainForm.CurDevInd).FlowUnitsConditions = ErrMsg
-                    MainForm.ToolStripStatusLabel14.Text = "FC: " + ErrMsg
+                fcValue = Mid(Reply, colonIndex + 1)
+                If Len(fcValue) > 0 Then
+                    allGiDevices(MainForm.CurDevInd).FlowUnitsConditions = fcValue
+                    MainForm.ToolStripStatusLabel14.Text = "FC: " + fcValue
                     ArgCounter = ArgCounter + 1
 
                     'NOTE: Save the info if FindDirectories panel is already opened
-                    If Not notUsed Then FindDirectoriesPanel.panelInstance.cmbKFMode.SelectedItem = allGiDevices(MainForm.CurDevInd).FlowUnitsConditions
+                    If Not findDirPanelClosed Then FindDirectoriesPanel.panelInstance.cmbKFMode.SelectedItem = allGiDevices(MainForm.CurDevInd).FlowUnitsConditions
                 Else
                     Console.WriteLine("Argument#3 is missing")
                     Return MessageComplete

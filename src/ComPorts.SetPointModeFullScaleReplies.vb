@@ -1,7 +1,4 @@
 Imports System.IO.Ports
-Imports br = BelraTra.BinaryRecord
-Imports bp = BelraTra.BinaryRecordParser
-Imports at = BelraTra.AppTitle
 
 Partial Public Class ComPorts
 
@@ -215,26 +212,26 @@ Partial Public Class ComPorts
     ''' </summary>
     Friend Function Process_E_Message(ByVal Reply As String) As Boolean
 
-        Dim PanelExists As Boolean = False
-        Dim PanelExists_2 As Boolean = False
+        Dim copyFilePanelExists As Boolean = False
+        Dim gasTablePanelExists As Boolean = False
         ' When more than one comm port found, these functions will be called one device only, hence the total received messages will be 1
         Dim totalReceivedMessages As Integer = 1
         Dim currentReceivedMessages As Integer
         Process_E_Message = False
 
 
-        ' check if FUC changes panel exists
+        ' check if the CopyFilePanel exists
         If CopyFilePanel.panelInstance Is Nothing Then
-            PanelExists = False
+            copyFilePanelExists = False
         Else
-            PanelExists = True
+            copyFilePanelExists = True
         End If
 
         ' Check if gas table panel exists
         If GasTablePanel.panelInstance Is Nothing Then
-            PanelExists_2 = False
+            gasTablePanelExists = False
         Else
-            PanelExists_2 = True
+            gasTablePanelExists = True
         End If
 
         ' On an empty reply nothing is written to the device record, the status bar or the panels.
@@ -246,11 +243,11 @@ Partial Public Class ComPorts
                 MainForm.ToolStripStatusLabel12.Text = "FS: " + Reply + " SLPM"
             End If
 
-            If Not (PanelExists = False) Then
+            If Not (copyFilePanelExists = False) Then
                 CopyFilePanel.GetInstance.lblMeterFullScale.Text = allGiDevices(MainForm.CurDevInd).FullScaleFlow
             End If
 
-            If Not (PanelExists_2 = False) Then
+            If Not (gasTablePanelExists = False) Then
                 GasTablePanel.GetInstance.lbFullScaleRange.Text = allGiDevices(MainForm.CurDevInd).FullScaleFlow
             End If
 

@@ -14,31 +14,28 @@ Partial Class ComPorts
     ''' with "U" or has nothing after it.
     ''' </summary>
     Friend Function Process_U_Message(ByVal Reply As String) As Boolean
-        Dim Vtext, tmp1, V2 As String
-        Dim ULen, i, j As Integer
-        Dim Param1, Param2 As String
+        Dim Vtext As String
+        Dim i, j As Integer
         Dim Result As Boolean = False
         Dim Delimiter As String = ","
         Dim fndpnl, t1pnl, flwal, fucpnl As Boolean
 
-        fndpnl = False : t1pnl = False : flwal = False : fucpnl = False
         Dim command As String
         Dim Expected_U_Count As Integer = 1
 
         ' Each flag is True when its panel is NOT open, so "If Not t1pnl" below means the panel
         ' exists and its labels can be written.
-        fndpnl = IIf(FindDirectoriesPanel.panelInstance Is Nothing, True, False)
-        t1pnl = IIf(Total1Panel.panelInstance Is Nothing, True, False)
-        flwal = IIf(FlowAlarmPanel.panelInstance Is Nothing, True, False)
-        fucpnl = IIf(FUC_Panel.panelInstance Is Nothing, True, False)
+        fndpnl = (FindDirectoriesPanel.panelInstance Is Nothing)
+        t1pnl = (Total1Panel.panelInstance Is Nothing)
+        flwal = (FlowAlarmPanel.panelInstance Is Nothing)
+        fucpnl = (FUC_Panel.panelInstance Is Nothing)
 
         command = Left(Reply, 1)
         j = 0
         If command = "U" Then 'flow rate units reply
             Vtext = Mid(Reply, 2)
-            ULen = Len(Vtext)
             ' A bare "U" reply changes nothing and returns False.
-            If ULen > 0 Then
+            If Len(Vtext) > 0 Then
                 If Len(Vtext) > 1 Then
                     command = Left(Vtext, 2)
                     If command = "UD" Then
@@ -54,8 +51,7 @@ Partial Class ComPorts
                         ' True.
                         j = InStr(command, Delimiter)
                         If j > 0 Then
-                            Param1 = Microsoft.VisualBasic.Left(command, j - 1)
-                            allGiDevices(My.Forms.MainForm.CurDevInd).UDUnitKfactor = Param1
+                            allGiDevices(My.Forms.MainForm.CurDevInd).UDUnitKfactor = Microsoft.VisualBasic.Left(command, j - 1)
                             command = Mid(command, j + 1)
                             allGiDevices(My.Forms.MainForm.CurDevInd).UDUnitTimeBase = command
                         Else
@@ -129,14 +125,12 @@ Partial Class ComPorts
 
     Friend Function Process_A_Message(ByVal Reply As String) As Boolean
         Dim Vtext As String
-        Dim ALen As Integer
         Dim Result As Boolean = False
-        Dim Delimiter As String = ":"
-        Dim Reply_U As String
+        Dim replyPrefix As String
         Dim flwalm As Boolean = False
 
         ' flwalm is True when the alarm panel is not open.
-        flwalm = IIf(FlowAlarmPanel.panelInstance Is Nothing, True, False)
+        flwalm = (FlowAlarmPanel.panelInstance Is Nothing)
 
         ' The branch is chosen by the first argument of the command in myCommandInfo, not by the
         ' reply text. myCommandInfo must therefore describe the command this reply answers.
@@ -163,8 +157,8 @@ Partial Class ComPorts
                 ' H and L need two arguments, while D and S need one. For D and S, any other count
                 ' does nothing and falls through to the final return.
                 If myCommandInfo.NumOfArg = 2 Then
-                    Reply_U = Microsoft.VisualBasic.Left(Reply, 2)
-                    If Reply_U = "AH" Then 'show existing High flow Alarm Value
+                    replyPrefix = Microsoft.VisualBasic.Left(Reply, 2)
+                    If replyPrefix = "AH" Then 'show existing High flow Alarm Value
                         Vtext = Microsoft.VisualBasic.Mid(Reply, 3)
                         ' Val reads the leading number and stops at the first non-numeric
                         ' character. An empty or non-numeric value stores 0. Example: "AH85.5"
@@ -196,8 +190,8 @@ Partial Class ComPorts
                 End If
             Case "l", "L"
                 If myCommandInfo.NumOfArg = 2 Then
-                    Reply_U = Microsoft.VisualBasic.Left(Reply, 2)
-                    If Reply_U = "AL" Then 'show existing Low flow Alarm Value
+                    replyPrefix = Microsoft.VisualBasic.Left(Reply, 2)
+                    If replyPrefix = "AL" Then 'show existing Low flow Alarm Value
                         Vtext = Microsoft.VisualBasic.Mid(Reply, 3)
                         allGiDevices(My.Forms.MainForm.CurDevInd).LowFlowAlarmLimit = Val(Vtext)
                         allGiDevices(My.Forms.MainForm.CurDevInd).FlowAlarmMode = "E"
@@ -221,8 +215,7 @@ Partial Class ComPorts
                 End If
             Case "s", "S"
                 If myCommandInfo.NumOfArg = 1 Then
-                    ALen = Len(Reply)
-                    If ALen = 1 Then
+                    If Len(Reply) = 1 Then
                         ' The single-character status is stored in the process info only. This
                         ' branch does not write it to settings.
                         allPiDevices(My.Forms.MainForm.CurDevInd).FlowAlarmReading = Reply
@@ -273,17 +266,13 @@ Partial Class ComPorts
     Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
         Dim Vtext As String
         Dim j As Integer
-        Dim ALen As Integer
         Dim Result As Boolean = False
         Dim Delimiter As String = ","
         Dim Param2 As String
-        Dim Reply_U As String
-        Dim tmp1 As Double
+        Dim replyPrefix As String
+        Dim zeroPercent As Double
         Dim Expected_Z_Count As Integer = 1
         Dim Z_ArgPtr As Integer
-        Dim gaspnl As Boolean
-
-        gaspnl = IIf(GasTablePanel.panelInstance Is Nothing, True, False)
 
         Select Case myCommandInfo.Arguments(0)
             Case "e", "E" 'enable Auto-Zero
@@ -392,21 +381,20 @@ Partial Class ComPorts
                         ' whole reply is taken as the prefix and the value is empty.
                         j = InStr(Reply, Delimiter)
                         If j = 0 Then j = Len(Reply) + 1
-                        Reply_U = Microsoft.VisualBasic.Left(Reply, j - 1)
+                        replyPrefix = Microsoft.VisualBasic.Left(Reply, j - 1)
                         If My.Forms.Diagnostic.FormCompLoaded Then
                             My.Forms.Diagnostic.lblDescr(3).Text = Reply
                         End If
                         ' Only the "ZNI" prefix is handled. Any other prefix, a completion code
                         ' included, returns False and leaves the stored status unchanged.
-                        If Reply_U = "ZNI" Then 'Auto-Zero is in-progress
+                        If replyPrefix = "ZNI" Then 'Auto-Zero is in-progress
                             allPiDevices(My.Forms.MainForm.CurDevInd).AutoZeroStatus = "N"
                             If My.Forms.EL_FromEE.DoZeroNow_Active Then
                                 My.Forms.EL_FromEE.Label5.Visible = True
                             End If
 
                             Vtext = Microsoft.VisualBasic.Mid(Reply, j + 1)
-                            ALen = Len(Vtext)
-                            If ALen > 0 Then
+                            If Len(Vtext) > 0 Then
                                 allPiDevices(My.Forms.MainForm.CurDevInd).AutoZeroNowStatus = Vtext
                                 If My.Forms.EL_FromEE.DoZeroNow_Active Then
                                     My.Forms.EL_FromEE.lblDacZeroCounts.Text = Vtext
@@ -420,14 +408,14 @@ Partial Class ComPorts
                                     ' 20.48 is 2048/100. Example: 1024 gives 1024/20.48 = 50.0,
                                     ' 3071 gives (4095-3071)/20.48 = 50.0, and 2048 gives 100.
                                     If CInt(Vtext) > 2048 Then
-                                        tmp1 = ((4095 - CInt(Vtext)) / 20.48)
+                                        zeroPercent = ((4095 - CInt(Vtext)) / 20.48)
                                     ElseIf CInt(Vtext) < 2048 Then
-                                        tmp1 = (CInt(Vtext) / 20.48)
+                                        zeroPercent = (CInt(Vtext) / 20.48)
                                     Else
-                                        tmp1 = 100
+                                        zeroPercent = 100
                                     End If
                                     ' "##0.0#" prints one or two decimals, so 50 becomes "50.0 %".
-                                    My.Forms.EL_FromEE.Label3.Text = Format(tmp1, "##0.0#") & " %"
+                                    My.Forms.EL_FromEE.Label3.Text = Format(zeroPercent, "##0.0#") & " %"
 
                                 End If
                             Else
@@ -462,11 +450,10 @@ Partial Class ComPorts
                     ' and sets the spinner to 2050.
                     j = InStr(Reply, Delimiter)
                     If j > 0 Then
-                        Reply_U = Microsoft.VisualBasic.Left(Reply, j - 1)
-                        If Reply_U = "ZV" Then
+                        replyPrefix = Microsoft.VisualBasic.Left(Reply, j - 1)
+                        If replyPrefix = "ZV" Then
                             Param2 = Microsoft.VisualBasic.Mid(Reply, j + 1)
-                            ALen = Len(Param2)
-                            If ALen > 0 Then
+                            If Len(Param2) > 0 Then
                                 allPiDevices(My.Forms.MainForm.CurDevInd).ZeroValue = Param2
                                 ' CInt throws on non-numeric text, and NumericUpDown throws if the
                                 ' value lies outside its Minimum..Maximum.

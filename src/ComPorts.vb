@@ -8,7 +8,7 @@ Partial Public Class ComPorts
     Private Const ModuleName As String = "ComPorts"
     Const MaxTxQueueLen As Integer = 20
     Const MaxSteps As Integer = 16
-    Friend myDblArray() As Double = {0, 0.0166666, 1, 60, 1440, 0.0000166, 0.001, 0.06, 1.44, _
+    Friend VolFlowUnitFactors() As Double = {0, 0.0166666, 1, 60, 1440, 0.0000166, 0.001, 0.06, 1.44, _
                                      0.0005886, 0.035315, 2.1189, 50.8536, 0.0044029, 0.264172, 15.8505, 380.412, 0.0036661, _
                                      0.2199691, 13.198301, 316.759232, 0.000000166, 0.000001, 0.00006, 0.00144, 0.00010483, 0.0062898, _
                                      0.3773928, 9.0574286, 1}
@@ -370,7 +370,7 @@ Partial Public Class ComPorts
     Friend Sub WriteCompleted(ByVal ar As IAsyncResult)
 
         'This method is called when the Write method completes.
-        Dim textBeingWritten As String = CType(ar.AsyncState, String)
+        Dim sendTime As String = CType(ar.AsyncState, String)
         ' The delegate is recovered from the remoting AsyncResult so that EndInvoke can be called.
         ' EndInvoke returns WriteToComPort's result and rethrows any exception it let escape.
         Dim del As WriteToComPortDelegate = CType(CType(ar, System.Runtime.Remoting.Messaging.AsyncResult).AsyncDelegate, WriteToComPortDelegate)
@@ -543,9 +543,7 @@ Partial Public Class ComPorts
     Friend Function ProcessTxQueue() As Boolean
 
         Dim textToWrite As String = ""
-        Dim sendCommand As String
-        Dim timeDate As DateTime
-        Dim ar As IAsyncResult
+        Dim sendTime As String
         Dim result As Boolean = False
 
 
@@ -583,11 +581,10 @@ Partial Public Class ComPorts
                 End If
                 '----------  RS485 code Added END -----------------
                 textToWrite = textToWrite + TxQueue(0) + Chr(13)
-                timeDate = DateTime.Now
-                sendCommand = timeDate.ToString()
+                sendTime = DateTime.Now.ToString()
                 ' WriteToComPort runs on a thread-pool thread, and WriteCompleted also runs off
                 ' the UI thread. The timestamp string travels as AsyncState.
-                ar = WriteToComPortDelegate1.BeginInvoke(textToWrite, AddressOf WriteCompleted, sendCommand)
+                WriteToComPortDelegate1.BeginInvoke(textToWrite, AddressOf WriteCompleted, sendTime)
                 ' Modification to show commands in progress
                 MainForm.ToolStripStatus_TQ.BackColor = Color.Yellow
                 ' Each sent command advances the bar one step. Menus and toolbar are re-enabled
@@ -610,7 +607,7 @@ Partial Public Class ComPorts
 
         Dim i As Integer
         ' Entries shift down by one, so the head is always index 0. Slot MaxTxQueueLen - 1 keeps
-        ' its old value, and slot MaxTxQueueLen is never written by the shown code.
+        ' its old value, and slot MaxTxQueueLen is never written.
         For i = 0 To MaxTxQueueLen - 2
             TxQueue(i) = TxQueue(i + 1)
         Next i
