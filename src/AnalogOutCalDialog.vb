@@ -47,7 +47,6 @@ Public Class AnalogOutCalDialog
         lblOffsetV2.Text = ""
         lblSpanC2.Text = ""
         lblOffsetC2.Text = ""
-        lblInputEU.Text = ""
         TextBox2.Text = ""
         ' Ends calibration and restores the reference and valve modes held in RefModeHold and
         ' ValveModeHold.
@@ -494,19 +493,14 @@ Public Class AnalogOutCalDialog
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         Dim IntValue As Integer
-        Dim TempString As String
         If Val(TextBox2.Text) >= -50.0 And Val(TextBox2.Text) < 50.0 Then
             If AnalogInterfaceOut = "V" Then
             Else
                 ' CInt rounds ties to even, so 2.5 is stored as 2 and 3.5 as 4. In 0-5 Vdc mode
                 ' nothing is sent.
                 IntValue = CInt(Val(TextBox2.Text))
-                TempString = Format(IntValue, "#0.######")
-                lblOffsetV2.Text = TempString
-                If AnalogInterfaceOut = "V" Then
-                Else
-                    ComPorts.SendComandToTxQueue("mw,6," & IntValue)
-                End If
+                lblOffsetV2.Text = Format(IntValue, "#0.######")
+                ComPorts.SendComandToTxQueue("mw,6," & IntValue)
             End If
         End If
     End Sub
@@ -514,14 +508,12 @@ Public Class AnalogOutCalDialog
     Private Sub TextBox2_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
         Dim KeyAscii As Integer = Asc(e.KeyChar)
         Dim IntValue As Integer
-        Dim TempString As String
         If Not IsNumeric(Chr(KeyAscii)) And KeyAscii <> 8 And KeyAscii <> 45 And KeyAscii <> 46 Then
             If KeyAscii = 13 Then
                 If Val(TextBox2.Text) >= -50.0 And Val(TextBox2.Text) < 50.0 Then
                     ' Same rounding and register as Button4_Click.
                     IntValue = CInt(Val(TextBox2.Text))
-                    TempString = Format(IntValue, "#0.######")
-                    lblOffsetV2.Text = TempString
+                    lblOffsetV2.Text = Format(IntValue, "#0.######")
                     If AnalogInterfaceOut = "V" Then
                     Else
                         ComPorts.SendComandToTxQueue("mw,6," & IntValue)

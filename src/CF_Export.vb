@@ -91,25 +91,19 @@ Public Class CF_Export
     Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
         Dim i As Integer
         Dim intIndex As Integer = 0
-        Dim strMyText As String
         ProgressBar1.Visible = False
         Label1.Visible = False
-        strMyText = "[Gas Independent Variables]" & vbCrLf
-        TextBox1.AppendText(strMyText)
+        TextBox1.AppendText("[Gas Independent Variables]" & vbCrLf)
         TextBox1.ScrollToCaret()
         For i = 0 To 63
-            strMyText = myIndex(i) & vbTab & myValue(i) & vbCrLf
-            TextBox1.AppendText(strMyText)
+            TextBox1.AppendText(myIndex(i) & vbTab & myValue(i) & vbCrLf)
             TextBox1.ScrollToCaret()
         Next
 
-        strMyText = "[Gas Dependent Variables]" & vbCrLf
-        i = 100
-        TextBox1.AppendText(strMyText)
+        TextBox1.AppendText("[Gas Dependent Variables]" & vbCrLf)
         TextBox1.ScrollToCaret()
         For intIndex = 0 To 34
-            strMyText = myIndex(intIndex + 64) & vbTab & myValue(intIndex + 64) & vbCrLf
-            TextBox1.AppendText(strMyText)
+            TextBox1.AppendText(myIndex(intIndex + 64) & vbTab & myValue(intIndex + 64) & vbCrLf)
             TextBox1.ScrollToCaret()
         Next
         ' Save checks this flag, not the button state. Clicking Save before this point only shows
@@ -121,7 +115,7 @@ Public Class CF_Export
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim EEP_File As String
-        Dim EffectiveMonth As String
+        Dim baseName As String
         Dim nChar As Integer
         Dim intIndex As Integer
 
@@ -136,16 +130,16 @@ Public Class CF_Export
             EEP_SaveFileDialog.RestoreDirectory = True
 
             EEP_File = myValue(1)
-            EffectiveMonth = EEP_File
+            baseName = EEP_File
             ' Keeps only the text after the last ":". For example, "a:b:c" becomes "c". Text with
             ' no colon, or empty text, is left as it is.
             Do
-                nChar = InStr(EffectiveMonth, ":")
+                nChar = InStr(baseName, ":")
                 If nChar <> 0 Then
-                    EffectiveMonth = Mid(EffectiveMonth, nChar + 1)
+                    baseName = Mid(baseName, nChar + 1)
                 End If
             Loop While (nChar <> 0)
-            EEP_File = EffectiveMonth
+            EEP_File = baseName
             EEP_SaveFileDialog.FileName = EEP_File
 
             Try
@@ -163,7 +157,7 @@ Public Class CF_Export
                             myWriter.Close()
                         Finally
                             If (myWriter IsNot Nothing) Then
-                                CType(myWriter, IDisposable).Dispose()
+                                myWriter.Dispose()
                             End If
                         End Try
 

@@ -34,8 +34,8 @@ Public Class CF_Import
         Dim ofd As New OpenFileDialog()
         Dim myStream As System.IO.Stream = Nothing
         Dim ReadLine As String
-        Dim tabPosition As Integer
-        Dim FieldDelimiterFound As Boolean = False
+        Dim delimiterPosition As Integer
+        Dim CommaDelimiterFound As Boolean = False
         Dim FieldDelimiter As String = vbTab
         Dim myIndex As Integer
         Dim myLine As String
@@ -58,23 +58,23 @@ Public Class CF_Import
                             ' Each line is taken as a name, a delimiter and a value, and only the
                             ' text after the first delimiter is kept.
                             FieldDelimiter = vbTab
-                            FieldDelimiterFound = False
-                            tabPosition = InStr(ReadLine, FieldDelimiter)           'Check if string has TABs
+                            CommaDelimiterFound = False
+                            delimiterPosition = InStr(ReadLine, FieldDelimiter)     'Check if string has TABs
 
                             ' A line without a tab is tried with a comma; the next line starts
                             ' again with a tab.
-                            If (tabPosition = 0) Then                               'IF no TABs, check if it uses commas
+                            If (delimiterPosition = 0) Then                         'IF no TABs, check if it uses commas
                                 FieldDelimiter = ","
                                 ' FieldDelimiter is now a single character in both cases.
-                                tabPosition = InStr(ReadLine, FieldDelimiter)
-                                If tabPosition > 0 Then
-                                    FieldDelimiterFound = True
+                                delimiterPosition = InStr(ReadLine, FieldDelimiter)
+                                If delimiterPosition > 0 Then
+                                    CommaDelimiterFound = True
                                 End If
                             End If
 
-                            If (tabPosition > 0) Then                             'TABs or commas were found
-                                myLine = Mid(ReadLine, tabPosition + 1)
-                                If (FieldDelimiterFound = True) Then              'only do this if the string has commas
+                            If (delimiterPosition > 0) Then                       'TABs or commas were found
+                                myLine = Mid(ReadLine, delimiterPosition + 1)
+                                If (CommaDelimiterFound = True) Then              'only do this if the string has commas
                                     ' Removes one double quote per pass until none are left in the
                                     ' value.
                                     Do
@@ -102,7 +102,6 @@ Public Class CF_Import
                     TextBox1.Text = ""
                     TextBox1.ForeColor = Color.Black
                     EE_Address = 0
-                    Dim strMyRec As String
                     Dim intIndex As Integer
                     ' Entries 0 to 63 map to addresses 0 to 63, and entries 64 to 98 map to
                     ' addresses 100 to 134. This mapping must match the one in Timer1_Tick.
@@ -110,8 +109,7 @@ Public Class CF_Import
                         If CF_Export.myValue(intIndex) = "ERROR" Then
                             TextBox1.ForeColor = Color.Red
                         End If
-                        strMyRec = EE_Address & vbTab & CF_Export.myValue(intIndex) & vbNewLine
-                        TextBox1.AppendText(strMyRec)
+                        TextBox1.AppendText(EE_Address & vbTab & CF_Export.myValue(intIndex) & vbNewLine)
                         TextBox1.ScrollToCaret()
                         EE_Address = EE_Address + 1
                         If intIndex = 63 Then EE_Address = 100

@@ -419,7 +419,6 @@ Public Class Diagnostic
 
         Next
 
-        ComNum = 0
         ' Resetting the hold to zero lets the next checked box restart the timer in
         ' CheckBox_Click.
         ComNumHold = ComNum

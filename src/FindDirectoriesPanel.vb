@@ -60,17 +60,17 @@ Public Class FindDirectoriesPanel
 
         ' Items are added only when the list is empty, so loading again does not duplicate them.
         If cmbVolUnits.Items.Count = 0 Then cmbVolUnits.Items.AddRange(New String() {"%", "SLPM", "SLPH", "MLPM", "MLPH", "SCFH", "LBPH", "LBPM", "UD"})
-        Dim a As Integer
+        Dim spacePos As Integer
         If Len(allGiDevices(MainForm.CurDevInd).VolFlowUnits) > 0 Then
             Dim units As String = allGiDevices(MainForm.CurDevInd).VolFlowUnits
             ' Removes every space from the stored units so they match the combo item text. For
             ' example, "SLPM " becomes "SLPM".
             Do
-                a = InStr(units, " ")
-                If a Then
-                    units = Strings.Left(units, a - 1) + Mid(units, a + 1)
+                spacePos = InStr(units, " ")
+                If spacePos Then
+                    units = Strings.Left(units, spacePos - 1) + Mid(units, spacePos + 1)
                 End If
-            Loop Until a = 0
+            Loop Until spacePos = 0
             cmbVolUnits.SelectedItem = units
         Else
             cmbVolUnits.SelectedItem = "%"
@@ -80,8 +80,7 @@ Public Class FindDirectoriesPanel
 
         ' An unknown or empty mode letter falls back to "Disabled".
         Dim KFModeTMP As String = "Disabled"
-        Dim KFModeHere As String = allGiDevices(MainForm.CurDevInd).KfactorMode
-        Select Case KFModeHere
+        Select Case allGiDevices(MainForm.CurDevInd).KfactorMode
             Case "D"
                 KFModeTMP = "Disabled"
             Case "I"
@@ -99,8 +98,7 @@ Public Class FindDirectoriesPanel
         If cmbTimeBase.Items.Count = 0 Then cmbTimeBase.Items.AddRange(New String() {"Second", "Minute", "Hour"})
         ' An unknown or empty time base letter falls back to "Minute".
         Dim TMBS As String = "Minute"
-        Dim UDTimeBase As String = allGiDevices(MainForm.CurDevInd).UDUnitTimeBase
-        Select Case UDTimeBase
+        Select Case allGiDevices(MainForm.CurDevInd).UDUnitTimeBase
             Case "S"
                 TMBS = "Second"
             Case "M"
@@ -181,13 +179,11 @@ Public Class FindDirectoriesPanel
             ' Sends the zero-based index; spinner value 5 gives "k,i,4".
             SendComandToTxQueue("k,i," & numInternalIndex.Value - 1)
         Else
-            Dim txtTMP As String
             ' Val reads only the leading numeric part of the text, and empty text gives 0, which
             ' the range check rejects. A rejected value sends no k command; an accepted one sends
             ' the number read.
             If CheckLimits(Val(txtUDKfactor.Text)) Then
-                txtTMP = Val(txtUDKfactor.Text)
-                SendComandToTxQueue("k,e," & txtTMP)
+                SendComandToTxQueue("k,e," & Val(txtUDKfactor.Text))
             End If
         End If
         If commands > 0 Then
@@ -199,11 +195,11 @@ Public Class FindDirectoriesPanel
         End If
     End Sub
 
-    Private Function CheckLimits(ByVal LowCutOff As Double) As Boolean
+    Private Function CheckLimits(ByVal kFactor As Double) As Boolean
         Dim Tmp As Boolean = True
         ' The accepted range is inclusive at both ends: 0.00001 to 999.9.
-        If LowCutOff < 0.00001 Or LowCutOff > 999.9 Then
-            MessageBox.Show("User Defined K-Factor Value is out of the range [0.00001-999.9]: " & LowCutOff.ToString & ControlChars.CrLf & "Please correct settings and try again!")
+        If kFactor < 0.00001 Or kFactor > 999.9 Then
+            MessageBox.Show("User Defined K-Factor Value is out of the range [0.00001-999.9]: " & kFactor.ToString & ControlChars.CrLf & "Please correct settings and try again!")
             Tmp = False
             Return Tmp
         Else
@@ -235,10 +231,6 @@ Public Class FindDirectoriesPanel
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         ' Nothing is done when the search found no directories or failed.
         If searchResults Is Nothing OrElse searchResults.Count < 1 Then Exit Sub
-
-        For Each dirName As String In searchResults
-
-        Next
     End Sub
 
 
@@ -256,8 +248,7 @@ Public Class FindDirectoriesPanel
         cmbVolUnits.SelectedItem = allGiDevices(MainForm.CurDevInd).VolFlowUnits
 
         Dim KFModeTMP As String = "Disabled"
-        Dim KFModeHere As String = allGiDevices(MainForm.CurDevInd).KfactorMode
-        Select Case KFModeHere
+        Select Case allGiDevices(MainForm.CurDevInd).KfactorMode
             Case "D"
                 KFModeTMP = "Disabled"
             Case "I"
@@ -272,8 +263,7 @@ Public Class FindDirectoriesPanel
 
         If cmbTimeBase.Items.Count = 0 Then cmbTimeBase.Items.AddRange(New String() {"Second", "Minute", "Hour"})
         Dim TMBS As String = "Minute"
-        Dim UDTimeBase As String = allGiDevices(MainForm.CurDevInd).UDUnitTimeBase
-        Select Case UDTimeBase
+        Select Case allGiDevices(MainForm.CurDevInd).UDUnitTimeBase
             Case "S"
                 TMBS = "Second"
             Case "M"
@@ -287,12 +277,11 @@ Public Class FindDirectoriesPanel
 
   
     Private Sub cmbVolUnits_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbVolUnits.SelectedIndexChanged
-        Dim UDUnitKfactorTempList, UDUnitTimeBase, CutOFFNumber As String
-        UDUnitKfactorTempList = " "
+        Dim UDUnitTimeBase As String
         ' While no shared instance exists, selection changes send nothing.
-        Dim checkmsgshown As Boolean = panelInstance Is Nothing
+        Dim IsPanelInstanceNull As Boolean = panelInstance Is Nothing
         If SetUpCompleted Then
-            If Not checkmsgshown Then
+            If Not IsPanelInstanceNull Then
                 If cmbVolUnits.SelectedIndex < 8 Then
                     ' A fixed unit is sent only when it differs from the device's cached units.
                     If cmbVolUnits.SelectedItem.ToString <> allGiDevices(MainForm.CurDevInd).VolFlowUnits Then
@@ -300,7 +289,6 @@ Public Class FindDirectoriesPanel
                     End If
                 Else
                     UDUnitTimeBase = "M"
-                    CutOFFNumber = "60"
                     Select Case cmbTimeBase.SelectedIndex
                         Case 0
                             UDUnitTimeBase = "S"
@@ -322,16 +310,6 @@ Public Class FindDirectoriesPanel
     ''' command, sent from the units combo or the execute button.
     ''' </summary>
     Private Sub cmbTimeBase_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbTimeBase.SelectedIndexChanged
-        Dim UDUnitTimeBase As String = "F"
-        Dim checkmsgshown As Boolean = panelInstance Is Nothing
-        If SetUpCompleted Then
-            If Not checkmsgshown Then
-                If Not cmbTimeBase.SelectedIndex < 0 Then
-
-                End If
-            End If
-        End If
-
     End Sub
 
     Private Sub txtUDUfactor_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtUDUfactor.KeyPress

@@ -1,5 +1,4 @@
 Public Class FlowAlarmPanel
-    Inherits TaskPanelBase
 
     Public Shared panelInstance As FlowAlarmPanel
     Private searchResults As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
@@ -52,14 +51,12 @@ Public Class FlowAlarmPanel
 
     Private Sub UpdateParameters()
 
-        With MainForm
-            MainForm.ProgressBar1.Visible = True
-            ' Minimum and Maximum are both 1, so the bar shows full.
-            MainForm.ProgressBar1.Minimum = 1
-            MainForm.ProgressBar1.Maximum = 1
-            MainForm.ProgressBar1.Value = 1
-            MainForm.ProgressBar1.Step = 1
-        End With
+        MainForm.ProgressBar1.Visible = True
+        ' Minimum and Maximum are both 1, so the bar shows full.
+        MainForm.ProgressBar1.Minimum = 1
+        MainForm.ProgressBar1.Maximum = 1
+        MainForm.ProgressBar1.Value = 1
+        MainForm.ProgressBar1.Step = 1
 
         ' The command is only queued here. The fields below are read from allGiDevices as they
         ' stand.

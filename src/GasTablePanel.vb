@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.Collections.ObjectModel
 
 Public Class GasTablePanel
-    Inherits BelraTra.TaskPanelBase
     Public Shared panelInstance As GasTablePanel
     Private searchResults As ReadOnlyCollection(Of String)
     Private directory As String
@@ -57,25 +56,25 @@ Public Class GasTablePanel
     End Sub
 
     Private Sub txtAlarmHTL_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim AllowedChrs As Integer
+        Dim KeyAscii As Integer
 
-        AllowedChrs = Asc(e.KeyChar)
+        KeyAscii = Asc(e.KeyChar)
 
         ' Only digits, backspace (8), minus (45) and decimal point (46) get through. Every other
         ' key is swallowed.
-        If Not IsNumeric(Chr(AllowedChrs)) And AllowedChrs <> 8 And AllowedChrs <> 45 And AllowedChrs <> 46 Then AllowedChrs = 0
+        If Not IsNumeric(Chr(KeyAscii)) And KeyAscii <> 8 And KeyAscii <> 45 And KeyAscii <> 46 Then KeyAscii = 0
 
-        If AllowedChrs = 0 Then e.Handled = True
+        If KeyAscii = 0 Then e.Handled = True
 
     End Sub
     Private Sub txtAlarmLTL_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim AllowedChrs As Integer
+        Dim KeyAscii As Integer
 
-        AllowedChrs = Asc(e.KeyChar)
+        KeyAscii = Asc(e.KeyChar)
 
-        If Not IsNumeric(Chr(AllowedChrs)) And AllowedChrs <> 8 And AllowedChrs <> 45 And AllowedChrs <> 46 Then AllowedChrs = 0
+        If Not IsNumeric(Chr(KeyAscii)) And KeyAscii <> 8 And KeyAscii <> 45 And KeyAscii <> 46 Then KeyAscii = 0
 
-        If AllowedChrs = 0 Then e.Handled = True
+        If KeyAscii = 0 Then e.Handled = True
 
     End Sub
 

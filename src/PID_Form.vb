@@ -124,9 +124,8 @@ Public Class PID_Form
         Dim strMessage As String
         Dim intStyle As MsgBoxStyle
         Dim strTitle As String
-        Dim blRes As MsgBoxResult
+        Dim response As MsgBoxResult
 
-        Dim aux1 As Double = 100
         If RadioButton1.Checked = True Then
             If btnStart.Text = "Stop Tuning" Then
                 btnStart.Text = "Start Tuning"
@@ -159,8 +158,8 @@ Public Class PID_Form
                     intStyle = vbOKCancel Or vbInformation Or vbDefaultButton2
                     strTitle = "Click [OK] when Ready, [Cancel] to Quit"
 
-                    blRes = MsgBox(strMessage, intStyle, strTitle)
-                    If blRes = vbOK Then
+                    response = MsgBox(strMessage, intStyle, strTitle)
+                    If response = vbOK Then
                         lblMessage1.ForeColor = Color.Red
                         lblMessage1.Text = "Auto Tune is in process"
                         lblMessage1.Visible = True

@@ -150,7 +150,6 @@ Public Class VTL_Form
         ' This also runs when RadioButton5 is chosen, because RadioButton4 then unchecks and the
         ' Else branch switches to auto mode.
         If RadioButton4.Checked Then
-            RadioButton4.Checked = True
             RadioButton5.Checked = False
             SendComandToTxQueue("mw,1000,1")  ' Valve DAC control = TRUE
             SendComandToTxQueue("v," & ValveModeHold) ' Valve check  (normal: C,M,B,0,1) set from Value Polling command (6)
@@ -164,7 +163,6 @@ Public Class VTL_Form
             ' Auto mode opens the valve and starts live flow polling. Manual table editing is
             ' locked while it runs.
             RadioButton5.Checked = True
-            RadioButton4.Checked = False
             cmdStartStop.Text = "Stop Update"
             Timer1.Interval = 1000
             Timer1.Start()
@@ -256,31 +254,31 @@ Public Class VTL_Form
     End Sub
 
     Private Sub btnBuildTable_Click(sender As Object, e As EventArgs) Handles btnBuildTable.Click
-        Dim i, j, incr, maxind As Integer
+        Dim i, j, incr, maxCount As Integer
         If (NumericUpDown1.Value >= 1000 And NumericUpDown1.Value <= 4095) Then
             ' do a saturation calulation on the anchor point Vmax,  Vmax*1.2 
             'Assume a non-zero voltage at maximum of 4096 (4095) count change voltage limit
-            maxind = Convert.ToInt32(NumericUpDown1.Value)
+            maxCount = Convert.ToInt32(NumericUpDown1.Value)
             ' Example: anchor 2200 gives 2640. That falls in 2000-3000, so the step is 150 and the
             ' table is 2640, 2490, ... 1440, 0.
-            maxind = maxind * 1.2
+            maxCount = maxCount * 1.2
             'Value step size (delta V (count)) based upon anchor count value
-            If maxind < 2000 Then
+            If maxCount < 2000 Then
                 incr = 100
-            ElseIf maxind > 3000 Then
+            ElseIf maxCount > 3000 Then
                 incr = 200
             Else
                 incr = 150
             End If
             ' The clamp comes after the step is chosen. So 3500 gives 4200, which picks step 200
             ' and is then clamped to 4095.
-            If maxind > 4095 Then
-                maxind = 4095
+            If maxCount > 4095 Then
+                maxCount = 4095
             End If
             ' assign a calculated table of 10 entries stepping down from Vmax*1.2
             For i = 0 To 9
-                ValveTableCnt(i) = maxind
-                maxind = maxind - incr
+                ValveTableCnt(i) = maxCount
+                maxCount = maxCount - incr
             Next
             ' The upload check requires the last entry, at address 40, to be zero.
             ValveTableCnt(9) = 0        ' Clobber this entry to zero
