@@ -199,14 +199,11 @@ Partial Public Class ComPorts
     ''' </summary>
     Friend Function Process_AT_Message(ByVal Reply As String) As Boolean
         Dim PositionCol As Integer
-        Dim mask As Integer
         Dim returnStatus As Boolean
         Dim CommandType As String
         Dim Separator As String
         Dim MessageSnippet As String
         Dim temp As String
-        Dim IndexEE As Integer
-        Dim iCurPos As Integer
 
         returnStatus = False
         Separator = ","
@@ -218,8 +215,6 @@ Partial Public Class ComPorts
             Case "s", "S"
 
                 If myCommandInfo.NumOfArg = 1 Then
-
-                    iCurPos = 1
 
                     If Len(Reply) > 0 Then
 
@@ -386,7 +381,6 @@ Partial Public Class ComPorts
                     ' arguments fail this check.
                     If Val(myCommandInfo.Arguments(0)) > 0 And Val(myCommandInfo.Arguments(0)) <= 100 Then
 
-                        iCurPos = 1
                         If Len(Reply) > 0 Then
 
                             CommandType = Left(Reply, 2)
@@ -430,7 +424,6 @@ Partial Public Class ComPorts
     Friend Function Process_MW_Message(ByVal Reply As String) As Boolean
 
         Dim PositionCol As Integer
-        Dim mask As Integer
         Dim returnStatus As Boolean
         Dim CommandType As String
         Dim Separator As String
@@ -537,7 +530,6 @@ Partial Public Class ComPorts
                 Return returnStatus
             End If
 
-        Else
         End If
         Return returnStatus
 

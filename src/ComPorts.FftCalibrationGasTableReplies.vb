@@ -7,13 +7,11 @@ Partial Public Class ComPorts
     ''' device and, when the FFT/DSP panel is open, shows them.
     ''' </summary>
     Friend Function Process_FT_Message(ByVal Reply As String) As Boolean
-        Process_FT_Message = False
-
         Dim index As Integer
         Dim ResultBol As Boolean = False
-        ' Nothing assigned to an Integer is 0, so density starts at zero. It counts the data
-        ' fields read and is compared with NumOfData at the end.
-        Dim density As Integer = Nothing
+        ' DataCounter starts at zero. It counts the data fields read and is compared with
+        ' NumOfData at the end.
+        Dim DataCounter As Integer = 0
         Dim NumOfData As Integer
         Dim FT_Field As String
         Dim Delim As String = ":"
@@ -61,7 +59,7 @@ Partial Public Class ComPorts
 
                             FT_Field = Mid(reply_temp, index + 1)
                             ' The first field is counted here, before the second field is checked.
-                            density = density + 1
+                            DataCounter = DataCounter + 1
                             If Len(FT_Field) > 0 Then
                                 allGiDevices(MainForm.CurDevInd).FFT_TargetLevel = FT_Field
                                 If myCommandInfo.NumOfArg = 1 Then
@@ -78,7 +76,7 @@ Partial Public Class ComPorts
                                         End If
                                     End If
                                 End If
-                                density = density + 1
+                                DataCounter = DataCounter + 1
                             Else
                                 Console.WriteLine("Argument#2 is missing")
                                 Return ResultBol
@@ -125,13 +123,13 @@ Partial Public Class ComPorts
                                             FFT_DSP_Panel.GetInstance.ComboBox1.SelectedIndex = CInt(Val(FT_Field))
                                         End If
                                     End If
-                                    density = density + 1
+                                    DataCounter = DataCounter + 1
                                     FT_Field = Mid(reply_temp, index + 1)
                                     If Len(FT_Field) > 0 Then
                                         If Not (NoPanel) Then
                                             FFT_DSP_Panel.GetInstance.lblSR.Text = FT_Field
                                         End If
-                                        density = density + 1
+                                        DataCounter = DataCounter + 1
                                     Else
                                         Console.WriteLine("Data Field #2 is missing")
                                         Return ResultBol
@@ -147,7 +145,7 @@ Partial Public Class ComPorts
                         Else
                             If (Val(reply_temp) >= 0 And Val(reply_temp) <= 5) Then
                                 allGiDevices(MainForm.CurDevInd).FFT_SampleRate = reply_temp
-                                density = density + 1
+                                DataCounter = DataCounter + 1
                             Else
                                 Console.WriteLine("Value of FFT Sample Rate is out of range.")
                                 Return ResultBol
@@ -181,7 +179,7 @@ Partial Public Class ComPorts
                                         FFT_DSP_Panel.GetInstance.numFFTtrigLevel.Value = CInt(Val(reply_temp))
                                     End If
                                 End If
-                                density = density + 1
+                                DataCounter = DataCounter + 1
                             Else
                                 Console.WriteLine("Value of FFT Trigger Level is out of range.")
                                 Return ResultBol
@@ -216,7 +214,7 @@ Partial Public Class ComPorts
                                         FFT_DSP_Panel.GetInstance.numFFT_MNT.Value = CInt(Val(reply_temp))
                                     End If
                                 End If
-                                density = density + 1
+                                DataCounter = DataCounter + 1
                             Else
                                 Console.WriteLine("Value of FFT Minimum Noize Threshold is out of range.")
                                 Return ResultBol
@@ -257,7 +255,7 @@ Partial Public Class ComPorts
                                         End If
                                     End If
                                 End If
-                                density = density + 1
+                                DataCounter = DataCounter + 1
                             Else
                                 Console.WriteLine("Value of FFT Mode is out of range.")
                                 Return ResultBol
@@ -297,7 +295,7 @@ Partial Public Class ComPorts
                                         End If
                                     End If
                                 End If
-                                density = density + 1
+                                DataCounter = DataCounter + 1
                             Else
                                 Console.WriteLine("Value of FFT Damping Mode is out of range.")
                                 Return ResultBol
@@ -317,9 +315,9 @@ Partial Public Class ComPorts
 #End Region
         End Select
 
-        ' An argument not listed in the Select leaves both NumOfData and density at zero, so they
-        ' compare equal.
-        If density = NumOfData Then
+        ' An argument not listed in the Select leaves both NumOfData and DataCounter at zero, so
+        ' they compare equal.
+        If DataCounter = NumOfData Then
             ResultBol = True
         End If
         Return ResultBol
@@ -331,11 +329,9 @@ Partial Public Class ComPorts
     ''' </summary>
     Friend Function Process_CS_Message(ByVal Reply As String) As Boolean
 
-        Process_CS_Message = False
-
         Dim index As Integer
         Dim ResultBol As Boolean = False
-        Dim density As Integer = Nothing
+        Dim DataCounter As Integer = 0
         Dim NumOfData As Integer
         Dim FT_Field As String
         Dim Delim As String = ":"
@@ -375,7 +371,7 @@ Partial Public Class ComPorts
                             End If
 
                             FT_Field = Mid(reply_temp, index + 1)
-                            density = density + 1
+                            DataCounter = DataCounter + 1
                             If Len(FT_Field) > 0 Then
                                 allGiDevices(MainForm.CurDevInd).HighFreqCutOff = FT_Field
                                 If myCommandInfo.NumOfArg = 1 Then
@@ -387,7 +383,7 @@ Partial Public Class ComPorts
                                     End If
                                 End If
 
-                                density = density + 1
+                                DataCounter = DataCounter + 1
                             Else
                                 Console.WriteLine("Data Field #2 is missing")
                                 Return ResultBol
@@ -418,7 +414,7 @@ Partial Public Class ComPorts
 
                             ' The device function is stored but not shown on any panel.
                             allGiDevices(MainForm.CurDevInd).DeviceFunction = reply_temp
-                            density = density + 1
+                            DataCounter = DataCounter + 1
                         Else
                             Console.WriteLine("Data Field #1 is missing")
                             Return ResultBol
@@ -449,7 +445,7 @@ Partial Public Class ComPorts
                                     CalibrationPanel.GetInstance.txtFSrange.Text = reply_temp
                                 End If
                             End If
-                            density = density + 1
+                            DataCounter = DataCounter + 1
                         Else
                             Console.WriteLine("Data Field #1 is missing")
                             Return ResultBol
@@ -486,7 +482,7 @@ Partial Public Class ComPorts
                                 End If
                             End If
 
-                            density = density + 1
+                            DataCounter = DataCounter + 1
                         Else
                             Console.WriteLine("Data Field #1 is missing")
                             Return ResultBol
@@ -515,7 +511,7 @@ Partial Public Class ComPorts
                                     CalibrationPanel.GetInstance.txtLowFlowCO.Text = reply_temp
                                 End If
                             End If
-                            density = density + 1
+                            DataCounter = DataCounter + 1
                         Else
                             Console.WriteLine("Data Field #1 is missing")
                             Return ResultBol
@@ -553,7 +549,7 @@ Partial Public Class ComPorts
                                     Return ResultBol
                                 End If
                             End If
-                            density = density + 1
+                            DataCounter = DataCounter + 1
                         Else
                             Console.WriteLine("Data Field #1 is missing")
                             Return ResultBol
@@ -569,7 +565,7 @@ Partial Public Class ComPorts
 #End Region
         End Select
 
-        If density = NumOfData Then
+        If DataCounter = NumOfData Then
             ResultBol = True
         End If
         Return ResultBol
@@ -581,11 +577,9 @@ Partial Public Class ComPorts
     ''' </summary>
     Friend Function Process_GD_Message(ByVal Reply As String) As Boolean
 
-        Process_GD_Message = False
-
         Dim index As Integer
         Dim ResultBol As Boolean = False
-        Dim density As Integer = Nothing
+        Dim DataCounter As Integer = 0
         Dim NumOfData As Integer
         Dim FT_Field As String
         Dim Delim As String = ":"
@@ -614,7 +608,7 @@ Partial Public Class ComPorts
                         End If
                     End If
                     reply_temp = Mid(reply_temp, index + 1)
-                    density = density + 1
+                    DataCounter = DataCounter + 1
                     index = InStr(reply_temp, Delim)
                     If (index > 0) Then
                         FT_Field = Left(reply_temp, index - 1)
@@ -624,7 +618,7 @@ Partial Public Class ComPorts
                                 GD_Panel.GetInstance.TextBox2.Text = FT_Field
                             End If
                         End If
-                        density = density + 1
+                        DataCounter = DataCounter + 1
                         reply_temp = Mid(reply_temp, index + 1)
                         index = InStr(reply_temp, Delim)
                         If (index > 0) Then
@@ -648,7 +642,7 @@ Partial Public Class ComPorts
                                         GD_Panel.GetInstance.TextBox4.Text = FT_Field
                                     End If
                                 End If
-                                density = density + 1
+                                DataCounter = DataCounter + 1
                             Else
                                 Console.WriteLine("Data Field #4 is missing")
                                 Return ResultBol
@@ -674,7 +668,7 @@ Partial Public Class ComPorts
             Return ResultBol
         End If
 
-        If density = NumOfData Then
+        If DataCounter = NumOfData Then
             ResultBol = True
         End If
         Return ResultBol
@@ -686,11 +680,9 @@ Partial Public Class ComPorts
     ''' </summary>
     Friend Function Process_G_Message(ByVal Reply As String) As Boolean
 
-        Process_G_Message = False
-
         Dim index As Integer
         Dim ResultBol As Boolean = False
-        Dim density As Integer = Nothing
+        Dim DataCounter As Integer = 0
         Dim NumOfData As Integer
         Dim FT_Field As String
         Dim Delim As String = "G"
@@ -728,7 +720,7 @@ Partial Public Class ComPorts
                             GasTablePanel.GetInstance.NumericUpDown1.Value = CInt(allGiDevices(MainForm.CurDevInd).GasTableNumber) + 1
                         End If
 
-                        density = density + 1
+                        DataCounter = DataCounter + 1
                     Else
                         Console.WriteLine("Gus Number Data Field is missing")
                         Return ResultBol
@@ -746,7 +738,7 @@ Partial Public Class ComPorts
             Console.WriteLine("Wrong Number of Arguments for 'G' command")
         End If
 
-        If density = NumOfData Then
+        If DataCounter = NumOfData Then
             ResultBol = True
         End If
         Return ResultBol

@@ -11,19 +11,18 @@ Partial Public Class ComPorts
         Dim Delimit As String
         Dim Pos As Integer
         Dim Temp As String
-        Dim NumDFarguments As Integer
-        Dim curTag As Integer
+        Dim DataCounter As Integer
+        Dim NumOfData As Integer
         Dim IsPanelInstanceNull As Boolean
         Dim retval As Boolean = False
         Dim CommEndTemp As String
 
         Delimit = ":"
-        IsPanelInstanceNull = False
         ' This is checked once, from the stored instance, so the panel is touched only when it
         ' already exists.
         IsPanelInstanceNull = (FUC_Panel.panelInstance Is Nothing)
 
-        curTag = 1
+        NumOfData = 1
         ' InStr is 1-based and returns 0 when there is no colon. Pos - 1 and Pos + 1 then slice
         ' around the first colon only.
         Pos = InStr(Reply, Delimit) : If Pos > 0 Then
@@ -52,7 +51,7 @@ Partial Public Class ComPorts
                         End If
 
                     End If
-                    NumDFarguments = NumDFarguments + 1
+                    DataCounter = DataCounter + 1
                 Else
                     Console.WriteLine("Data Field #3 is missing")
                     ' Every early exit returns retval, which is still False at that point.
@@ -70,8 +69,8 @@ Partial Public Class ComPorts
 
         End If
 
-        ' NumDFarguments counts the fields stored. curTag is the number expected for this reply.
-        If NumDFarguments = curTag Then
+        ' DataCounter counts the fields stored. NumOfData is the number expected for this reply.
+        If DataCounter = NumOfData Then
             retval = True
         End If
         Return retval
@@ -88,21 +87,20 @@ Partial Public Class ComPorts
         Dim Temp As String
         Dim TempSub As String
         Dim Pos As Integer
-        Dim NumDFarguments As Integer
-        Dim curTag As Integer
+        Dim DataCounter As Integer
+        Dim NumOfData As Integer
         Dim IsPanelInstanceNull As Boolean
         Dim retval As Boolean = False
         Dim CommEndTemp As String
 
         Delimit = ":"
-        IsPanelInstanceNull = False
         IsPanelInstanceNull = (FUC_Panel.panelInstance Is Nothing)
 
         ' Arguments(0) is read with no bound check, so the command must carry at least one
         ' argument.
         Select Case myCommandInfo.Arguments(0)
             Case "s"
-                curTag = 2
+                NumOfData = 2
                 Pos = InStr(Reply, Delimit) : If Pos > 0 Then
                     Temp = Left(Reply, Pos - 1) : If Temp = "FPS" Then
                         CommEndTemp = Mid(Reply, Pos + 1)
@@ -114,22 +112,12 @@ Partial Public Class ComPorts
                             ' This is stored before the second field is checked. A reply missing
                             ' its second field still leaves the first one in the record.
                             allGiDevices(MainForm.CurDevInd).STD_T = Temp
-                            If myCommandInfo.NumOfArg = 1 Then
-                                If Not IsPanelInstanceNull Then
-
-                                End If
-                            End If
-                            NumDFarguments = NumDFarguments + 1
+                            DataCounter = DataCounter + 1
 
                             TempSub = Mid(CommEndTemp, Pos + 1)
                             If Len(TempSub) > 0 Then
                                 allGiDevices(MainForm.CurDevInd).STD_P = TempSub
-                                If myCommandInfo.NumOfArg = 1 Then
-                                    If Not IsPanelInstanceNull Then
-
-                                    End If
-                                End If
-                                NumDFarguments = NumDFarguments + 1
+                                DataCounter = DataCounter + 1
                             Else
                                 Console.WriteLine("Data Field #2 is missing")
                                 Return retval
@@ -150,7 +138,7 @@ Partial Public Class ComPorts
 
                 End If
             Case "n"
-                curTag = 2
+                NumOfData = 2
                 Pos = InStr(Reply, Delimit) : If Pos > 0 Then
                     Temp = Left(Reply, Pos - 1) : If Temp = "FPN" Then
                         CommEndTemp = Mid(Reply, Pos + 1)
@@ -158,18 +146,12 @@ Partial Public Class ComPorts
                         Pos = InStr(CommEndTemp, Delimit) : If Pos > 0 Then
                             Temp = Left(CommEndTemp, Pos - 1)
                             allGiDevices(MainForm.CurDevInd).Normal_T = Temp
-                            If myCommandInfo.NumOfArg = 1 Then
-
-                            End If
-                            NumDFarguments = NumDFarguments + 1
+                            DataCounter = DataCounter + 1
 
                             TempSub = Mid(CommEndTemp, Pos + 1)
                             If Len(TempSub) > 0 Then
                                 allGiDevices(MainForm.CurDevInd).Normal_P = TempSub
-                                If myCommandInfo.NumOfArg = 1 Then
-
-                                End If
-                                NumDFarguments = NumDFarguments + 1
+                                DataCounter = DataCounter + 1
                             Else
                                 Console.WriteLine("Data Field #2 is missing")
                                 Return retval
@@ -190,7 +172,7 @@ Partial Public Class ComPorts
                 End If
 
             Case "c"
-                curTag = 2
+                NumOfData = 2
                 Pos = InStr(Reply, Delimit) : If Pos > 0 Then
                     Temp = Left(Reply, Pos - 1) : If Temp = "FPC" Then
                         CommEndTemp = Mid(Reply, Pos + 1)
@@ -205,7 +187,7 @@ Partial Public Class ComPorts
                                     EditConfig.txtBoxes(11).Text = allGiDevices(MainForm.CurDevInd).Actual_T
                                 End If
                             End If
-                            NumDFarguments = NumDFarguments + 1
+                            DataCounter = DataCounter + 1
 
                             TempSub = Mid(CommEndTemp, Pos + 1)
                             If Len(TempSub) > 0 Then
@@ -223,7 +205,7 @@ Partial Public Class ComPorts
 
                                 End If
 
-                                NumDFarguments = NumDFarguments + 1
+                                DataCounter = DataCounter + 1
                             Else
                                 Console.WriteLine("Data Field #2 is missing")
                                 Return retval
@@ -245,7 +227,7 @@ Partial Public Class ComPorts
 
         End Select
 
-        If NumDFarguments = curTag Then
+        If DataCounter = NumOfData Then
             retval = True
         End If
         Return retval
@@ -262,23 +244,22 @@ Partial Public Class ComPorts
         Dim LeftReadSideStr As String
         Dim RightReadSideStr As String
         Dim Pos As Integer
-        Dim NumDFarguments As Integer
-        Dim curTag As Integer
+        Dim DataCounter As Integer
+        Dim NumOfData As Integer
         Dim IsPanelInstanceNull As Boolean
         Dim retval As Boolean = False
 
         Delimit = ":"
-        IsPanelInstanceNull = False
         IsPanelInstanceNull = (FindDirectoriesPanel.panelInstance Is Nothing)
         Select Case myCommandInfo.Arguments(0)
 
             Case "D", "d"
                 If myCommandInfo.NumOfArg = 1 Then
-                    curTag = 1
+                    NumOfData = 1
                     ' The whole reply must equal "KD", and no payload is read.
                     If Reply = "KD" Then
                         allGiDevices(MainForm.CurDevInd).KfactorMode = "D"
-                        NumDFarguments = NumDFarguments + 1
+                        DataCounter = DataCounter + 1
                         ' This is serialized after KfactorMode is set, so the saved record
                         ' includes the new mode.
                         My.Settings.AppdbData(MainForm.CurDevInd) = BusSettingsDialog.GetStringRecord(MainForm.CurDevInd)
@@ -290,7 +271,7 @@ Partial Public Class ComPorts
 
             Case "I", "i"
                 If myCommandInfo.NumOfArg = 2 Then
-                    curTag = 2
+                    NumOfData = 2
                     ' Example "KI[7]Name=x": after the two-letter prefix the rest is "[7]Name=x".
                     ' The text before "]" is "[7", and dropping its first character gives the
                     ' index "7".
@@ -306,7 +287,7 @@ Partial Public Class ComPorts
                             ' the save happens only after the name is found.
                             allGiDevices(MainForm.CurDevInd).KfactorMode = "I"
                             allGiDevices(MainForm.CurDevInd).KFInternalIndex = LeftReadSideStr
-                            NumDFarguments = NumDFarguments + 1
+                            DataCounter = DataCounter + 1
                             RightReadSideStr = Mid(RightReadSideStr, Pos + 1)
                             If Len(RightReadSideStr) > 0 Then
                                 Delimit = "="
@@ -321,7 +302,7 @@ Partial Public Class ComPorts
                                     If Not IsPanelInstanceNull Then
                                         FindDirectoriesPanel.GetInstance().lblKFIIName.Text = LeftReadSideStr
                                     End If
-                                    NumDFarguments = NumDFarguments + 1
+                                    DataCounter = DataCounter + 1
                                 Else
                                     Console.WriteLine("KF Command Data Field #3 is missing")
                                     Return retval
@@ -342,7 +323,7 @@ Partial Public Class ComPorts
 
             Case "E", "e"
                 If myCommandInfo.NumOfArg = 2 Then
-                    curTag = 1
+                    NumOfData = 1
                     LeftReadSideStr = Left(Reply, 2) : If LeftReadSideStr = "KE" Then
                         RightReadSideStr = Mid(Reply, 3)
                         ' Everything after "KE" is stored as the user-defined value, with no
@@ -350,7 +331,7 @@ Partial Public Class ComPorts
                         If Len(RightReadSideStr) > 0 Then
                             allGiDevices(MainForm.CurDevInd).KFUserDefindVal = RightReadSideStr
                             allGiDevices(MainForm.CurDevInd).KfactorMode = "E"
-                            NumDFarguments = NumDFarguments + 1
+                            DataCounter = DataCounter + 1
                             ' KFUserDefindVal and KfactorMode are both set before this save, so
                             ' the saved record holds both.
                             My.Settings.AppdbData(MainForm.CurDevInd) = BusSettingsDialog.GetStringRecord(MainForm.CurDevInd)
@@ -366,7 +347,7 @@ Partial Public Class ComPorts
 
         End Select
 
-        If NumDFarguments = curTag Then
+        If DataCounter = NumOfData Then
             retval = True
         End If
         Return retval
@@ -384,19 +365,18 @@ Partial Public Class ComPorts
         Dim Temp As String
         Dim TempSub As String
         Dim Pos As Integer
-        Dim NumDFarguments As Integer
-        Dim curTag As Integer
+        Dim DataCounter As Integer
+        Dim NumOfData As Integer
         Dim IsPanelInstanceNull As Boolean
         Dim retval As Boolean = False
         Dim CommEndTemp As String
 
         Delimit = ":"
-        IsPanelInstanceNull = False
         IsPanelInstanceNull = (OtherGasPanel.panelInstance Is Nothing)
 
         Select Case myCommandInfo.Arguments(0)
             Case "m"
-                curTag = 1
+                NumOfData = 1
                 Pos = InStr(Reply, Delimit) : If Pos > 0 Then
                     LeftReadSideStr = Left(Reply, Pos - 1) : If LeftReadSideStr = "OGM" Then
                         Temp = Mid(Reply, Pos + 1)
@@ -414,7 +394,7 @@ Partial Public Class ComPorts
                                     End If
                                 End If
                             End If
-                            NumDFarguments = NumDFarguments + 1
+                            DataCounter = DataCounter + 1
                         Else
                             Console.WriteLine("Data Field #1is missing")
                             Return retval
@@ -431,7 +411,7 @@ Partial Public Class ComPorts
                 End If
 
             Case "g"
-                curTag = 1
+                NumOfData = 1
                 Pos = InStr(Reply, Delimit) : If Pos > 0 Then
                     LeftReadSideStr = Left(Reply, Pos - 1) : If LeftReadSideStr = "OGG" Then
                         Temp = Mid(Reply, Pos + 1)
@@ -442,7 +422,7 @@ Partial Public Class ComPorts
                                     OtherGasPanel.GetInstance().TextBox1.Text = Temp
                                 End If
                             End If
-                            NumDFarguments = NumDFarguments + 1
+                            DataCounter = DataCounter + 1
                         Else
                             Console.WriteLine("Data Field #1is missing")
                             Return retval
@@ -459,7 +439,7 @@ Partial Public Class ComPorts
                 End If
 
             Case "r"
-                curTag = 1
+                NumOfData = 1
                 Pos = InStr(Reply, Delimit) : If Pos > 0 Then
                     LeftReadSideStr = Left(Reply, Pos - 1) : If LeftReadSideStr = "OGR" Then
                         Temp = Mid(Reply, Pos + 1)
@@ -470,7 +450,7 @@ Partial Public Class ComPorts
                                     OtherGasPanel.GetInstance().TextBox2.Text = Temp
                                 End If
                             End If
-                            NumDFarguments = NumDFarguments + 1
+                            DataCounter = DataCounter + 1
                         Else
                             Console.WriteLine("Data Field #1 is missing")
                             Return retval
@@ -487,7 +467,7 @@ Partial Public Class ComPorts
                 End If
 
             Case "c"
-                curTag = 2
+                NumOfData = 2
                 Pos = InStr(Reply, Delimit) : If Pos > 0 Then
                     LeftReadSideStr = Left(Reply, Pos - 1) : If LeftReadSideStr = "OGC" Then
                         CommEndTemp = Mid(Reply, Pos + 1)
@@ -504,7 +484,7 @@ Partial Public Class ComPorts
                                     OtherGasPanel.GetInstance().TextBox3.Text = Temp
                                 End If
                             End If
-                            NumDFarguments = NumDFarguments + 1
+                            DataCounter = DataCounter + 1
 
                             TempSub = Mid(CommEndTemp, Pos + 1)
                             If Len(TempSub) > 0 Then
@@ -514,7 +494,7 @@ Partial Public Class ComPorts
                                         OtherGasPanel.GetInstance().TextBox4.Text = TempSub
                                     End If
                                 End If
-                                NumDFarguments = NumDFarguments + 1
+                                DataCounter = DataCounter + 1
                             Else
                                 Console.WriteLine("Data Field #2 is missing")
                                 Return retval
@@ -536,7 +516,7 @@ Partial Public Class ComPorts
                 End If
 
             Case "z"
-                curTag = 1
+                NumOfData = 1
                 Pos = InStr(Reply, Delimit) : If Pos > 0 Then
                     LeftReadSideStr = Left(Reply, Pos - 1) : If LeftReadSideStr = "OGZ" Then
                         Temp = Mid(Reply, Pos + 1)
@@ -547,7 +527,7 @@ Partial Public Class ComPorts
                                     OtherGasPanel.GetInstance().TextBox5.Text = Temp
                                 End If
                             End If
-                            NumDFarguments = NumDFarguments + 1
+                            DataCounter = DataCounter + 1
                         Else
                             Console.WriteLine("Data Field #1 is missing")
                             Return retval
@@ -564,7 +544,7 @@ Partial Public Class ComPorts
                 End If
 
             Case "w"
-                curTag = 1
+                NumOfData = 1
                 Pos = InStr(Reply, Delimit) : If Pos > 0 Then
                     LeftReadSideStr = Left(Reply, Pos - 1) : If LeftReadSideStr = "OGW" Then
                         Temp = Mid(Reply, Pos + 1)
@@ -575,7 +555,7 @@ Partial Public Class ComPorts
                                     OtherGasPanel.GetInstance().TextBox6.Text = Temp
                                 End If
                             End If
-                            NumDFarguments = NumDFarguments + 1
+                            DataCounter = DataCounter + 1
                         Else
                             Console.WriteLine("Data Field #1 is missing")
                             Return retval
@@ -591,7 +571,7 @@ Partial Public Class ComPorts
 
         End Select
 
-        If NumDFarguments = curTag Then
+        If DataCounter = NumOfData Then
             retval = True
         End If
         Return retval

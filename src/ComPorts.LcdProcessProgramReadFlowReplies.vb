@@ -16,14 +16,13 @@ Partial Public Class ComPorts
         Dim Mask As Integer
         Dim MaskIn As Integer
         Dim MaskOut As Integer
-        Dim LCDpaneOn As Boolean
+        Dim NoLcdPanel As Boolean
         Dim DataCounter As Integer
         Dim NumOfData As Integer
         Dim Done As Boolean = False
-        LCDpaneOn = False
         ' True means no LCD panel instance exists. Controls are touched only when this is False,
         ' and the device value is stored either way.
-        LCDpaneOn = LCD_Panel.panelInstance Is Nothing
+        NoLcdPanel = LCD_Panel.panelInstance Is Nothing
 
         ' An unmatched sub-command letter parses nothing and leaves NumOfData at 0.
         Select Case myCommandInfo.Arguments(0)
@@ -40,7 +39,7 @@ Partial Public Class ComPorts
                             ' The panel is refreshed only when the command carried just the
                             ' sub-command letter. With more arguments the value is still stored.
                             If myCommandInfo.NumOfArg = 1 Then
-                                If LCDpaneOn = False Then
+                                If NoLcdPanel = False Then
                                     ' "S" selects the first entry and any other value selects the
                                     ' second.
                                     If DataReply = "S" Then
@@ -77,7 +76,7 @@ Partial Public Class ComPorts
                         If Len(DataReply) > 0 Then
                             allGiDevices(MainForm.CurDevInd).LCD_ScreenTime = DataReply
                             If myCommandInfo.NumOfArg = 1 Then
-                                If LCDpaneOn = False Then
+                                If NoLcdPanel = False Then
                                     ' Val yields 0 for non-numeric text. NumericUpDown throws
                                     ' ArgumentOutOfRangeException when the value falls outside its
                                     ' Minimum to Maximum range.
@@ -111,7 +110,7 @@ Partial Public Class ComPorts
                         If Len(DataReply) > 0 Then
                             allGiDevices(MainForm.CurDevInd).LCD_Contrast = DataReply
                             If myCommandInfo.NumOfArg = 1 Then
-                                If LCDpaneOn = False Then
+                                If NoLcdPanel = False Then
                                     LCD_Panel.GetInstance.NumLCDContrast.Value = CInt(Val(DataReply))
                                 End If
                             End If
@@ -142,7 +141,7 @@ Partial Public Class ComPorts
                         If Len(DataReply) > 0 Then
                             allGiDevices(MainForm.CurDevInd).LCD_BackLight = DataReply
                             If myCommandInfo.NumOfArg = 1 Then
-                                If LCDpaneOn = False Then
+                                If NoLcdPanel = False Then
                                     LCD_Panel.GetInstance.NumLCD_BL.Value = CInt(Val(DataReply))
                                 End If
                             End If
@@ -172,7 +171,7 @@ Partial Public Class ComPorts
                         DataReply = Mid(Reply, Delimeter_Ind + 1)
                         If Len(DataReply) > 0 Then
                             allGiDevices(MainForm.CurDevInd).LCD_Mask = DataReply
-                            If LCDpaneOn = False Then
+                            If NoLcdPanel = False Then
                                 ' The "&H" prefix makes CInt read the field as hex, and a non-hex
                                 ' field raises InvalidCastException. Only bits 0 to 3 map to check
                                 ' boxes, so "5" (0101) checks boxes 0 and 2.
@@ -232,12 +231,8 @@ Partial Public Class ComPorts
         Dim Done As Boolean = False
         Dim Ind As Integer
         Dim TotalPIDevice As Integer
-        Dim PIpaneOn As Boolean
-        PIpaneOn = False
 
         NumOfData = 5
-        ' True means no CopyFilePanel instance exists.
-        PIpaneOn = CopyFilePanel.panelInstance Is Nothing
 
         ' The reply is five comma-separated fields, e.g. "12.5,300,0,1,0004": VolFlow "12.5",
         ' Total1Reading "300", a third field, FlowAlarmReading "1" and DiagnosticEventReg "0004".
@@ -355,17 +350,16 @@ Partial Public Class ComPorts
         Dim Mask As Integer
         Dim MaskIn As Integer
         Dim MaskOut As Integer
-        Dim DatalogPaneOn As Boolean
+        Dim NoDataLogPanel As Boolean
         Dim DataCounter As Integer
         Dim NumOfData As Integer
         Dim Done As Boolean = False
         Dim Index As Integer
         Dim Delimeter_SP_Time As String
 
-        DatalogPaneOn = False
         ' True means no DataLog panel instance exists, and the panel controls are touched only
         ' when this is False.
-        DatalogPaneOn = DataLog_Panel.panelInstance Is Nothing
+        NoDataLogPanel = DataLog_Panel.panelInstance Is Nothing
 
         Select Case myCommandInfo.Arguments(0)
 
@@ -379,7 +373,7 @@ Partial Public Class ComPorts
                         If Len(DataReply) > 0 Then
                             allGiDevices(MainForm.CurDevInd).PSP_Mode = DataReply
                             If myCommandInfo.NumOfArg = 1 Then
-                                If DatalogPaneOn = False Then
+                                If NoDataLogPanel = False Then
                                     ' "E" selects RadioButton1 and anything else selects
                                     ' RadioButton2.
                                     If DataReply = "E" Then
@@ -417,7 +411,7 @@ Partial Public Class ComPorts
                         If Len(DataReply) > 0 Then
                             allGiDevices(MainForm.CurDevInd).PSP_Loop = DataReply
                             If myCommandInfo.NumOfArg = 1 Then
-                                If DatalogPaneOn = False Then
+                                If NoDataLogPanel = False Then
                                     ' Here "E" maps to RadioButton4 and anything else to
                                     ' RadioButton3, the reverse of the button order used for the
                                     ' mode.
@@ -461,7 +455,7 @@ Partial Public Class ComPorts
                                 allGiDevices(MainForm.CurDevInd).PSP_RunFlag = False
                             End If
                             If myCommandInfo.NumOfArg = 1 Then
-                                If DatalogPaneOn = False Then
+                                If NoDataLogPanel = False Then
                                     If DataReply = "R" Then
                                         DataLog_Panel.GetInstance.CheckBox1.Checked = True
                                     Else
@@ -537,7 +531,7 @@ Partial Public Class ComPorts
                                         ' the step number, so this checks for 2 arguments where
                                         ' the other sub-commands check for 1.
                                         If myCommandInfo.NumOfArg = 2 Then
-                                            If DatalogPaneOn = False Then
+                                            If NoDataLogPanel = False Then
                                                 DataLog_Panel.GetInstance.SPText(Index).Text = PSPsetPoint(Index)
                                                 DataLog_Panel.GetInstance.TimeText(Index).Text = PSPtime(Index)
                                             End If
@@ -585,13 +579,13 @@ Partial Public Class ComPorts
                         DataReply = Mid(Reply, Delimeter_Ind + 1)
                         If Len(DataReply) > 0 Then
                             allGiDevices(MainForm.CurDevInd).PSP_Mask = DataReply
-                            If DatalogPaneOn = False Then
+                            If NoDataLogPanel = False Then
                                 BaseMask_Hex = "&H" & DataReply
                                 If myCommandInfo.NumOfArg = 1 Then
                                     MaskOut = CInt(BaseMask_Hex)
                                     ' Sixteen boxes map bits 0 to 15, so "8001" checks boxes 0 and
                                     ' 15 and clears the rest.
-                                    For Ind = 0 To 15
+                                    For Ind = 0 To MaxSteps - 1
                                         Mask = 1 << Ind
                                         MaskIn = Mask And MaskOut
                                         If MaskIn > 0 Then
@@ -687,9 +681,6 @@ Partial Public Class ComPorts
                                 DataReply = Mid(Reply, Delimeter_Ind + 1)
                                 If Len(DataReply) > 0 Then
                                     RTDstatus = Val(DataReply)
-                                    If RTDstatus = 0 Then
-                                    Else
-                                    End If
                                 Else
                                     Console.WriteLine("Argument#1 is missing")
                                     Process_READ_Message = Done
@@ -748,11 +739,10 @@ Partial Public Class ComPorts
     Friend Function Process_F_Message(ByVal Reply As String) As Boolean
         Dim NumOfData As Integer
         Dim Done As Boolean = False
-        Dim FUC_PaneOn As Boolean
+        Dim NoFucPanel As Boolean
         Dim DataCounter As Integer
         Dim PI_device As Integer
-        FUC_PaneOn = False
-        FUC_PaneOn = FUC_Panel.panelInstance Is Nothing
+        NoFucPanel = FUC_Panel.panelInstance Is Nothing
 
         NumOfData = 1
 
@@ -763,7 +753,7 @@ Partial Public Class ComPorts
             End If
 
 
-            If FUC_PaneOn = False Then
+            If NoFucPanel = False Then
                 FUC_Panel.GetInstance.lbFlowRate.Text = Reply
             End If
 

@@ -32,12 +32,11 @@ Friend Function Process_NG_Message(ByVal Reply As String) As Boolean
 
     Res = False
     Delimitor = ":"
-    Dim GUI_Is_Busy As Boolean
+    Dim NoPanel As Boolean
 
-    GUI_Is_Busy = False
     ' True when no NG_Panel instance exists. Every control write below is then skipped, but the
     ' reply is still parsed and counted.
-    GUI_Is_Busy = NG_Panel.panelInstance Is Nothing
+    NoPanel = NG_Panel.panelInstance Is Nothing
 
     ' Arguments(0) must exist and hold the sub-command letter. A letter not listed here parses
     ' nothing and leaves both counts at zero.
@@ -57,7 +56,7 @@ Friend Function Process_NG_Message(ByVal Reply As String) As Boolean
                     Arg = Microsoft.VisualBasic.Mid(Reply, ArgPosn + 1)
                     If (Len(Arg) > 0) Then          ' to convert from string to number
                         If myCommandInfo.NumOfArg = 1 Then
-                            If Not GUI_Is_Busy Then            '  3/20/13
+                            If Not NoPanel Then            '  3/20/13
                                 ' Val returns 0 for text without leading digits, so "0" and "abc"
                                 ' both select RadioButton1. Any nonzero number, such as "1" or
                                 ' "2x", selects RadioButton2.
@@ -101,7 +100,7 @@ Friend Function Process_NG_Message(ByVal Reply As String) As Boolean
                     If (Len(Arg) > 0) Then          ' to convert from string to number
                         If myCommandInfo.NumOfArg = 1 Then
 
-                            If Not GUI_Is_Busy Then
+                            If Not NoPanel Then
 
                                 NG_Panel.GetInstance().TextBox1.Text = Arg
                             End If
@@ -136,7 +135,7 @@ Friend Function Process_NG_Message(ByVal Reply As String) As Boolean
                     If (Len(Arg) > 0) Then          ' to convert from string to number
                         If myCommandInfo.NumOfArg = 1 Then
 
-                            If Not GUI_Is_Busy Then
+                            If Not NoPanel Then
 
                                 NG_Panel.GetInstance().TextBox2.Text = Arg
                             End If
@@ -180,7 +179,7 @@ Friend Function Process_NG_Message(ByVal Reply As String) As Boolean
                         ' sub-command letter. A reply to a command with values is counted but
                         ' leaves the boxes as typed.
                         If myCommandInfo.NumOfArg = 1 Then
-                            If Not GUI_Is_Busy Then
+                            If Not NoPanel Then
 
                                 NG_Panel.GetInstance().TextBox3.Text = Arg
                             End If
@@ -190,7 +189,7 @@ Friend Function Process_NG_Message(ByVal Reply As String) As Boolean
                         If (Len(Arg) > 0) Then
                             '  If the TextBox is empty, the following code cannot convert back to number because of a null string
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not GUI_Is_Busy Then
+                                If Not NoPanel Then
 
                                     NG_Panel.GetInstance().TextBox4.Text = Arg
                                 End If
@@ -234,7 +233,7 @@ Friend Function Process_NG_Message(ByVal Reply As String) As Boolean
                     If ArgPosn > 0 Then
                         Arg = Microsoft.VisualBasic.Left(Remainder, ArgPosn - 1)
                         If myCommandInfo.NumOfArg = 1 Then
-                            If Not GUI_Is_Busy Then
+                            If Not NoPanel Then
 
                                 NG_Panel.GetInstance.TextBox5.Text = Arg
                             End If
@@ -244,7 +243,7 @@ Friend Function Process_NG_Message(ByVal Reply As String) As Boolean
                         If (Len(Arg) > 0) Then
                             '  If the TextBox is empty, the following code cannot convert back to number because of a null string
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not GUI_Is_Busy Then
+                                If Not NoPanel Then
 
                                     NG_Panel.GetInstance().TextBox6.Text = Arg
                                 End If
@@ -299,17 +298,16 @@ Friend Function Process_DE_Message(ByVal Reply As String) As Boolean
     Dim Delimitor As String
     Dim ArgPosn As Integer
     Dim Arg As String
-    Dim GUI_Is_Busy As Boolean
+    Dim NoPanel As Boolean
 
 
     Res = False
 
     Delimitor = ":"
 
-    GUI_Is_Busy = False
     ' True when no AER_Panel instance exists. The labels are then left alone, but the alarm word
     ' is still parsed and counted.
-    GUI_Is_Busy = AER_Panel.panelInstance Is Nothing
+    NoPanel = AER_Panel.panelInstance Is Nothing
 
     ArgToExpect = 1
     ' NumOfArg = 0 is tested first, so Arguments(0) is read only when the command carried
@@ -332,7 +330,7 @@ Friend Function Process_DE_Message(ByVal Reply As String) As Boolean
                     ' is not caught here.
                     Extracted_Val = CInt(Message)
                     allPiDevices(MainForm.CurDevInd).DiagnosticEventReg = Arg
-                    If Not GUI_Is_Busy Then
+                    If Not NoPanel Then
 
                         ' Only bits 0 to 13 are shown, so Ulabels needs at least 14 entries, and
                         ' bits 14 and up are ignored. With 8197, labels 0, 2 and 13 get a red "X"
@@ -386,7 +384,7 @@ Friend Function Process_DE_Message(ByVal Reply As String) As Boolean
                     Message = "&H" + Arg
                     Extracted_Val = CInt(Message)
                     allPiDevices(MainForm.CurDevInd).DiagnosticEventReg = Arg
-                    If Not GUI_Is_Busy Then
+                    If Not NoPanel Then
                         For PosVal = 0 To 13
                             Mask = 1 << PosVal
                             Masked_Val = Mask And Extracted_Val
@@ -455,16 +453,15 @@ Friend Function Process_DM_Message(ByVal Reply As String) As Boolean
     Dim Delimitor As String
     Dim ArgPosn As Integer
     Dim Arg As String
-    Dim GUI_Is_Busy As Boolean
+    Dim NoPanel As Boolean
 
 
     Res = False
 
     Delimitor = ":"
 
-    GUI_Is_Busy = False
     ' True when no AER_Panel instance exists. The mask checkboxes are then left alone.
-    GUI_Is_Busy = AER_Panel.panelInstance Is Nothing
+    NoPanel = AER_Panel.panelInstance Is Nothing
 
     ArgToExpect = 1
 
@@ -482,7 +479,7 @@ Friend Function Process_DM_Message(ByVal Reply As String) As Boolean
                 ' a command with arguments is still parsed and counted, but leaves the masks
                 ' unchanged.
                 If myCommandInfo.NumOfArg = 0 Then
-                    If Not GUI_Is_Busy Then
+                    If Not NoPanel Then
                         ' chkMask needs at least 14 entries. Bit n sets checkbox n, so "DM:3"
                         ' checks boxes 0 and 1 and clears the rest.
                         For PosVal = 0 To 13
@@ -540,17 +537,16 @@ Friend Function Process_DL_Message(ByVal Reply As String) As Boolean
     Dim Delimitor As String
     Dim ArgPosn As Integer
     Dim Arg As String
-    Dim GUI_Is_Busy As Boolean
+    Dim NoPanel As Boolean
 
 
     Res = False
 
     Delimitor = ":"
 
-    GUI_Is_Busy = False
     ' DL writes to SEM_Panel, not AER_Panel, so it is that panel's instance that decides whether
     ' checkboxes are updated.
-    GUI_Is_Busy = SEM_Panel.panelInstance Is Nothing
+    NoPanel = SEM_Panel.panelInstance Is Nothing
 
     ArgToExpect = 1
 
@@ -565,7 +561,7 @@ Friend Function Process_DL_Message(ByVal Reply As String) As Boolean
                 Message = "&H" + Arg
                 Extracted_Val = CInt(Message)
                 If myCommandInfo.NumOfArg = 0 Then
-                    If Not GUI_Is_Busy Then
+                    If Not NoPanel Then
                         ' SEM_Panel.chkMask needs at least 14 entries for this loop. "DL:3" checks
                         ' boxes 0 and 1 and clears the rest.
                         For PosVal = 0 To 13
@@ -629,19 +625,17 @@ Friend Function Process_SL_Message(ByVal Reply As String) As Boolean
     Dim Remainder As String
     Dim ArgToExpect As Integer
     Dim Sp As Integer
-    Dim SEL_GUI_Is_Busy As Boolean
-    Dim SEM_GUI_Is_Busy As Boolean
+    Dim NoSelPanel As Boolean
+    Dim NoSemPanel As Boolean
     Res = False
     Delimitor = ":"
 
 
 
-    SEL_GUI_Is_Busy = False
-    SEM_GUI_Is_Busy = False
     ' Each flag is True when its panel has no instance. Device data in allGiDevices is still
     ' updated when the panel is closed.
-    SEL_GUI_Is_Busy = SEL_Panel.panelInstance Is Nothing
-    SEM_GUI_Is_Busy = SEM_Panel.panelInstance Is Nothing
+    NoSelPanel = SEL_Panel.panelInstance Is Nothing
+    NoSemPanel = SEM_Panel.panelInstance Is Nothing
 
 
     Select Case myCommandInfo.Arguments(0)   ' based on second argument of command  SL,s; SL,m; SL,; SL,l; 
@@ -665,7 +659,7 @@ Friend Function Process_SL_Message(ByVal Reply As String) As Boolean
                         ' is open. If the second field then turns out to be missing, the value
                         ' stays stored even though the reply is rejected.
                         allGiDevices(MainForm.CurDevInd).SEL_CI = Arg
-                        If Not SEL_GUI_Is_Busy Then
+                        If Not NoSelPanel Then
                             SEL_Panel.GetInstance().lblSEL_CI.Text = Arg
                             ' The spinner shows one less than a positive value, and the value
                             ' itself for zero or less, so "SLS:5,12" sets it to 4. The result must
@@ -685,7 +679,7 @@ Friend Function Process_SL_Message(ByVal Reply As String) As Boolean
                         Arg = Microsoft.VisualBasic.Mid(Remainder, ArgPosn + 1)
                         If (Len(Arg) > 0) Then
                             allGiDevices(MainForm.CurDevInd).SEL_RC = Arg
-                            If Not SEL_GUI_Is_Busy Then
+                            If Not NoSelPanel Then
                                 SEL_Panel.GetInstance().lblSEL_RC.Text = Arg
                             End If
                             ArgsActuallyReceived = ArgsActuallyReceived + 1
@@ -724,7 +718,7 @@ Friend Function Process_SL_Message(ByVal Reply As String) As Boolean
                         If (Len(Arg) > 0) Then
                             Message = "&H" + Arg
                             Extracted_Val = CInt(Message)
-                            If Not SEM_GUI_Is_Busy Then
+                            If Not NoSemPanel Then
 
                                 ' SL,M covers 16 bits, so SEM_Panel.chkMask needs 16 entries here,
                                 ' two more than DL uses. "SLM:8001" checks boxes 0 and 15 and
@@ -775,14 +769,6 @@ Friend Function Process_SL_Message(ByVal Reply As String) As Boolean
                         If (Len(Arg) > 0) Then
                             Message = "&H" + Arg
                             Extracted_Val = CInt(Message)
-                            If Not SEM_GUI_Is_Busy Then
-                                For PosVal = 0 To 15
-                                    Mask = 1 << PosVal
-                                    Masked_Val = Mask And Extracted_Val
-
-                                Next PosVal
-
-                            End If
                             ArgsActuallyReceived = ArgsActuallyReceived + 1
 
                         Else              '     <<<<<== Argument #1 is missing in the reply
@@ -822,7 +808,7 @@ Friend Function Process_SL_Message(ByVal Reply As String) As Boolean
                     allGiDevices(MainForm.CurDevInd).SEL_Date = ""
                     allGiDevices(MainForm.CurDevInd).SEL_Time = ""
                     allGiDevices(MainForm.CurDevInd).SEL_Code = ""
-                    If Not SEL_GUI_Is_Busy Then
+                    If Not NoSelPanel Then
 
                         SEL_Panel.GetInstance().lblDate.Text = ""
                         SEL_Panel.GetInstance().lblTime.Text = ""
@@ -846,7 +832,7 @@ Friend Function Process_SL_Message(ByVal Reply As String) As Boolean
                         Arg = Microsoft.VisualBasic.Left(Reply, ArgPosn - 1)
                         allGiDevices(MainForm.CurDevInd).SEL_Date = Arg
                         EL_FromEE.allELRecords(El).EL_Date = Arg
-                        If Not SEL_GUI_Is_Busy Then
+                        If Not NoSelPanel Then
                             SEL_Panel.GetInstance().lblDate.Text = Arg
                         End If
                         ArgsActuallyReceived = ArgsActuallyReceived + 1
@@ -857,7 +843,7 @@ Friend Function Process_SL_Message(ByVal Reply As String) As Boolean
                             Arg = Microsoft.VisualBasic.Left(Remainder, ArgPosn - 1)
                             allGiDevices(MainForm.CurDevInd).SEL_Time = Arg
                             EL_FromEE.allELRecords(El).EL_Time = Arg
-                            If Not SEL_GUI_Is_Busy Then
+                            If Not NoSelPanel Then
                                 SEL_Panel.GetInstance().lblTime.Text = Arg
                             End If
 
@@ -882,15 +868,10 @@ Friend Function Process_SL_Message(ByVal Reply As String) As Boolean
                                             '9/18/13
 
                                             EL_FromEE.allELRecords(El).EventDescription = EventCodeDesc(Val(Arg))
-                                            If Not SEL_GUI_Is_Busy Then
+                                            If Not NoSelPanel Then
                                                 SEL_Panel.GetInstance().lblEventCode.Text = Arg
                                                 SEL_Panel.GetInstance().lblEventDesc.Text = EventCodeDesc(Val(Arg))
 
-                                            End If
-                                            If (EL_FromEE.EL_Active) Then
-                                                Dim ARowData As String
-
-                                                ARowData = EL_FromEE.allELRecords(El).EventIndex + vbTab + EL_FromEE.allELRecords(El).EL_Date + vbTab + EL_FromEE.allELRecords(El).EL_Time + vbTab + EL_FromEE.allELRecords(El).EventCode + vbTab + EL_FromEE.allELRecords(El).EventDescription + vbCrLf
                                             End If
 
                                             ArgsActuallyReceived = ArgsActuallyReceived + 1
@@ -939,7 +920,7 @@ Friend Function Process_SL_Message(ByVal Reply As String) As Boolean
                             ' or the command carried a value.
                             allGiDevices(MainForm.CurDevInd).SEL_LM = Arg
                             If (myCommandInfo.NumOfArg = 1) Then
-                                If Not SEL_GUI_Is_Busy Then
+                                If Not NoSelPanel Then
                                     ' Both buttons are set explicitly, so exactly one of the two
                                     ' is checked afterwards.
                                     If Arg = "E" Then

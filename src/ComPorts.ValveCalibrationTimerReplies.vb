@@ -1,9 +1,5 @@
 Partial Public Class ComPorts
 
-#Region "Variables"
-
-#End Region
-
 #Region "Command Process"
 
 #Region "Computed Message Process"
@@ -15,7 +11,7 @@ Partial Public Class ComPorts
     ''' </summary>
     Friend Function Process_V_Message(Reply As String) As Boolean
 
-        Dim No_Response As Integer
+        Dim NumOfData As Integer
         Dim True_Flag As Boolean = False
         Dim Set_Ind As Integer
 
@@ -23,13 +19,12 @@ Partial Public Class ComPorts
         ' when the reply arrived.
         Dim CopyFile_NotActive As Boolean = (CopyFilePanel.panelInstance Is Nothing)
         Dim FUC_NotActive As Boolean = (FUC_Panel.panelInstance Is Nothing)
-        Dim entries As Integer
 
         Select Case myCommandInfo.Arguments(0)
 
             Case "a", "A"
 
-                No_Response = 1
+                NumOfData = 1
 
                 ' The argument matches in either case, but the reply must be exactly "VA" in upper
                 ' case.
@@ -99,7 +94,7 @@ Partial Public Class ComPorts
 
             Case "c", "C"
 
-                No_Response = 1
+                NumOfData = 1
 
                 If (Reply = "VC") Then
                     ' Valve Mode set request to Closed
@@ -155,7 +150,7 @@ Partial Public Class ComPorts
             ' while a mixture is active.
             Case "o", "O"
 
-                No_Response = 1
+                NumOfData = 1
 
                 If (Reply = "VO") Then
                     ' Valve Mode set request to Open
@@ -198,7 +193,7 @@ Partial Public Class ComPorts
             ' S reads the current mode, so any of the three mode replies is accepted and stored.
             Case "s", "S"    ' V,S
 
-                No_Response = 1
+                NumOfData = 1
 
                 If (Reply = "VC") Then
                     ' Valve Mode set request to Closed
@@ -302,8 +297,6 @@ Partial Public Class ComPorts
                 End If
 
         End Select
-        ' Every case returns early on a refused reply, so a matched case reaching here accepted one.
-        entries = 1
 
 
         ' Runs after every reply that gets past the checks above, and also when the argument
@@ -354,7 +347,8 @@ Partial Public Class ComPorts
         End If
 
 
-        If (entries = No_Response) Then True_Flag = True
+        ' Every case returns early on a refused reply, so a matched case reaching here accepted one.
+        If (NumOfData = 1) Then True_Flag = True
         Return True_Flag
 
     End Function
@@ -366,18 +360,15 @@ Partial Public Class ComPorts
     ''' </summary>
     Friend Function Process_C_Message(Reply As String) As Boolean
 
-        Dim No_Response As Integer
+        Dim NumOfData As Integer
         Dim True_Flag As Boolean = False
-        Dim line As String
         Dim FUC_NotActive As Boolean = (FUC_Panel.panelInstance Is Nothing)
-
-        line = ","
 
         Select Case myCommandInfo.Arguments(0)
 
             Case "r", "R"
                 If (myCommandInfo.NumOfArg = 1) Then
-                    No_Response = 1
+                    NumOfData = 1
 
                     ' Any non-empty reply is stored as-is as the reading string. It is not parsed.
                     If (Len(Reply) > 0) Then
@@ -396,7 +387,7 @@ Partial Public Class ComPorts
 
             Case "c", "C"
                 If (myCommandInfo.NumOfArg = 1) Then
-                    No_Response = 1
+                    NumOfData = 1
 
                     If (Reply = "CC") Then
                         ' The device only acknowledges the clear with "CC", so the reading is set
@@ -415,7 +406,7 @@ Partial Public Class ComPorts
                 End If
         End Select
 
-        If (No_Response = 1) Then True_Flag = True
+        If (NumOfData = 1) Then True_Flag = True
         Return True_Flag
 
 
