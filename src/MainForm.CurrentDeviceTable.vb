@@ -39,28 +39,25 @@ Partial Public Class MainForm
         ColumnStyle2.Width = 150
         TableLayoutPanel1.ColumnStyles.Add(ColumnStyle2)
 
-        ' Column styles apply in the order they are added, not by variable name. So this third
-        ' style, 70 wide, sizes the set point column, and the widths run 50, 150, 70, 120, 150,
-        ' 34.
-        Dim ColumnStyle6 As New Windows.Forms.ColumnStyle()
-        ColumnStyle6.SizeType = Windows.Forms.SizeType.Absolute
-        ColumnStyle6.Width = 70
-        TableLayoutPanel1.ColumnStyles.Add(ColumnStyle6)
+        Dim ColumnStyle3 As New Windows.Forms.ColumnStyle()
+        ColumnStyle3.SizeType = Windows.Forms.SizeType.Absolute
+        ColumnStyle3.Width = 70
+        TableLayoutPanel1.ColumnStyles.Add(ColumnStyle3)
 
         Dim ColumnStyle4 As New Windows.Forms.ColumnStyle()
         ColumnStyle4.SizeType = Windows.Forms.SizeType.Absolute
         ColumnStyle4.Width = 120
         TableLayoutPanel1.ColumnStyles.Add(ColumnStyle4)
 
-        Dim ColumnStyle3 As New Windows.Forms.ColumnStyle()
-        ColumnStyle3.SizeType = Windows.Forms.SizeType.Absolute
-        ColumnStyle3.Width = 150
-        TableLayoutPanel1.ColumnStyles.Add(ColumnStyle3)
-
         Dim ColumnStyle5 As New Windows.Forms.ColumnStyle()
         ColumnStyle5.SizeType = Windows.Forms.SizeType.Absolute
-        ColumnStyle5.Width = 34
+        ColumnStyle5.Width = 150
         TableLayoutPanel1.ColumnStyles.Add(ColumnStyle5)
+
+        Dim ColumnStyle6 As New Windows.Forms.ColumnStyle()
+        ColumnStyle6.SizeType = Windows.Forms.SizeType.Absolute
+        ColumnStyle6.Width = 34
+        TableLayoutPanel1.ColumnStyles.Add(ColumnStyle6)
 
 
 

@@ -38,7 +38,6 @@ Partial Public Class MainForm
             Case "AppendToReceiveCommandBufer"
                 ' AccessForm runs on the UI thread through AccessFormMarshal, so MakeData also
                 ' runs there and blocks the caller for as long as it takes.
-                IncomingBuffer = "" ' Putting IncomingBuffer = Nothing will produce runtime error
                 IncomingBuffer = formText
                 MakeData(IncomingBuffer)
 

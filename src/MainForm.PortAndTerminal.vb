@@ -80,18 +80,17 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub TrimTextBoxContents()
-        Dim myReader As New RichTextBox
+        Dim scratchBox As New RichTextBox
         Dim len As Integer = maximumTextBoxLength \ 2
         ' Keeps about the newest half of maximumTextBoxLength characters. With 10000 and 12000
         ' characters held, the selection starts at 7001 with length 5000. Select rejects a
         ' negative start, so call this only when TextLength is at least len - 1.
         rtbMonitor.Select(rtbMonitor.TextLength - len + 1, len)
         ' Copying through a scratch RichTextBox keeps the formatting of the kept text.
-        myReader.Rtf = rtbMonitor.SelectedRtf
+        scratchBox.Rtf = rtbMonitor.SelectedRtf
         rtbMonitor.Clear()
-        rtbMonitor.Rtf = myReader.Rtf
-        myReader.Dispose()
-        myReader = Nothing
+        rtbMonitor.Rtf = scratchBox.Rtf
+        scratchBox.Dispose()
         ' Puts the caret at the end so later text goes after the kept tail.
         rtbMonitor.SelectionStart = rtbMonitor.TextLength
 
@@ -127,8 +126,7 @@ Partial Public Class MainForm
     End Sub
     Private Sub UpdatePI_Mask(ByVal logMask As Integer)
         Dim iL As Byte
-        Dim mask, i, found As Integer
-        i = 0
+        Dim mask, found As Integer
         For iL = 0 To 15
             ' Bits 0 to 2 of logMask check CheckBox2 to CheckBox4, and other bits have no effect.
             ' A mask of 5 (binary 101) checks CheckBox2 and CheckBox4. Boxes are only ever checked
@@ -145,7 +143,6 @@ Partial Public Class MainForm
                         MyPortSettingsDialog.CheckBox4.Checked = True
                     Case 3
                 End Select
-                i += 1
             End If
         Next
 
@@ -252,7 +249,7 @@ Partial Public Class MainForm
             ' This needs a selected entry in cmbPort, because SelectedIndex -1 is out of range for
             ' the array.
             UserPort1.SelectedPort.PortName = ComPorts.myPortNames(MyPortSettingsDialog.cmbPort.SelectedIndex)
-            myColor = ToolStripStatus_TQ.BackColor
+            tqLabelBackColor = ToolStripStatus_TQ.BackColor
             If MyPortSettingsDialog.chkOpenComPortOnStartup.Checked Then
                 UserPort1.PortOpen = UserPort1.OpenComPort()
                 ' ReadyToTransmit is set True even if the open failed.
@@ -420,23 +417,23 @@ Partial Public Class MainForm
                 End If
             End If
         Next
-        ' A reply can arrive in several chunks, so text gathers in strRxTerm across calls and is
+        ' A reply can arrive in several chunks, so text gathers in strRxMessage across calls and is
         ' handed on only when a chunk carries a CR. Every CR is stripped first, so any text after
         ' a CR in the same chunk joins this message: "OK\rAB" gives "OKAB".
-        strRxTerm = strRxTerm & Data
+        strRxMessage = strRxMessage & Data
         If blFlagCR Then
-            UserPort1.RxString = strRxTerm
+            UserPort1.RxString = strRxMessage
             ' ProcessRxMessage runs only while ReadyToTransmit is False, which means a command is
             ' still waiting for this reply. A line that arrives with nothing outstanding is only
             ' shown in lblRs.
             If Not UserPort1.ReadyToTransmit Then       '                            3-20-11
-                UserPort1.ProcessRxMessage(strRxTerm)
+                UserPort1.ProcessRxMessage(strRxMessage)
             End If
             UserPort1.ReadyToTransmit = True            'ready to execute the next comm. line
-            lblRs.Text = strRxTerm
-            ToolStripStatus_TQ.BackColor = myColor
-            Debug.Print("Filtered - " & strRxTerm)
-            strRxTerm = ""                               ' Empty the received string   '3/20/11
+            lblRs.Text = strRxMessage
+            ToolStripStatus_TQ.BackColor = tqLabelBackColor
+            Debug.Print("Filtered - " & strRxMessage)
+            strRxMessage = ""                               ' Empty the received string   '3/20/11
         End If
 
     End Sub
@@ -445,7 +442,7 @@ Partial Public Class MainForm
 
         Dim msgRxTimeOut As String = "Slave Responce Time Out!" & vbCrLf & _
                 "Do you want to continue?"
-        Dim Bar1 As MsgBoxResult
+        Dim answer As MsgBoxResult
         Dim Style As MsgBoxStyle = MsgBoxStyle.Critical Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2
         Dim Title As String = "Communication Error"
         Dim outStr As String
@@ -543,8 +540,8 @@ Partial Public Class MainForm
                 If savedErrorRep Then                           'Add 11/24/13
                     ' The box is modal, but the other form timers, such as tmrTxQueue, keep
                     ' ticking while it is open.
-                    Bar1 = MsgBox(msgRxTimeOut, Style, Title)
-                    If Bar1 = MsgBoxResult.Yes Then
+                    answer = MsgBox(msgRxTimeOut, Style, Title)
+                    If answer = MsgBoxResult.Yes Then
                         ' Yes empties the transmit queue and restarts the all-device sync from its
                         ' timer.
                         ComPorts.TxQueueTailIndex = 0
@@ -586,8 +583,8 @@ Partial Public Class MainForm
                     msgRxTimeOut = "No Responce from Slave Device: " & (CurDevInd + 1).ToString & "  Address: " & strCurrentAddress & vbCrLf & _
                     "Do you want to continue Device Synchronization?"
                     If savedErrorRep Then                 'Add 11/24/13
-                        Bar1 = MsgBox(msgRxTimeOut, Style, Title)
-                        If Bar1 = MsgBoxResult.Yes Then
+                        answer = MsgBox(msgRxTimeOut, Style, Title)
+                        If answer = MsgBoxResult.Yes Then
                             UserPort1.ReadyToTransmit = True
                         Else
                             SyncCurrentActive = False

@@ -145,7 +145,6 @@ Partial Public Class MainForm
     Public Function GetPITable() As DataTable
         Dim MyDataTable As DataTable
         MyDataTable = New DataTable
-        Dim PIData(1, 1) As String
         Dim w, cc As Integer
         Dim EVtotalUnits As String
         ' Create Column
@@ -160,8 +159,6 @@ Partial Public Class MainForm
         Dim MyDataRow As DataRow
         MyDataRow = MyDataTable.NewRow()
 
-        Dim DataRowIdx As Integer
-        DataRowIdx = 0
         ' Fill Data into DataTable 
         MyDataRow("Device") = CStr(CurDevInd + 1)
         MyDataRow("Tag Name") = myDeviceName(CurDevInd)
@@ -173,7 +170,6 @@ Partial Public Class MainForm
         DeviceNum(0).Text = CurDevInd + 1
         TagName(0).Text = myDeviceName(CurDevInd)
         FlowRate(0).Text = allPiDevices(CurDevInd).VolFlow & " " & allGiDevices(CurDevInd).VolFlowUnits
-        EVtotalUnits = Total1Panel.GetVolumeBasedEU(allGiDevices(CurDevInd).VolFlowUnits)
         Totalizer(0).Text = allPiDevices(CurDevInd).Total1Reading & " " & EVtotalUnits
         FlowAlarm(0).Text = allPiDevices(CurDevInd).FlowAlarmReading
 
@@ -184,7 +180,6 @@ Partial Public Class MainForm
         Dim oneline As String
         Dim twoline As String
         Dim val1, val2 As Integer
-        Dim timeandDatestring As String
         Dim EVlength As Integer
         Dim dtNow As DateTime
 
@@ -264,8 +259,6 @@ Partial Public Class MainForm
                 End If
             End If
             btnPILogControl.Enabled = True
-            If (PILogRecActive = True) Then
-            End If
         End If
 
         ' check and save for alarm status
@@ -274,7 +267,6 @@ Partial Public Class MainForm
             ' A flow alarm line is written only when the reading differs from the last one logged,
             ' so the alarm log holds transitions rather than every poll.
             If (FAlarmStatusHold <> allPiDevices(CurDevInd).FlowAlarmReading) Then
-                PIdatastring = ""
                 dtNow = DateTime.Now
                 PIdatastring = dtNow.ToString("MM/dd/yyyy HH:mm:ss") & Chr(9)
                 oneline = PIdatastring & " Flow Alarm: " & Chr(9) & allPiDevices(CurDevInd).FlowAlarmReading
@@ -292,7 +284,6 @@ Partial Public Class MainForm
                     ' back below the limit. Val returns 0 for a non-numeric reading, so such a
                     ' reading never reaches a positive limit.
                     If (Val(allPiDevices(CurDevInd).Total1Reading) >= allGiDevices(CurDevInd).Total1VolLimit And Total1HitLimit = False) Then
-                        PIdatastring = ""
                         dtNow = DateTime.Now
                         PIdatastring = dtNow.ToString("MM/dd/yyyy HH:mm:ss") & Chr(9)
                         oneline = PIdatastring & " Total#1: " & Chr(9) & allPiDevices(CurDevInd).Total1Reading
@@ -353,14 +344,8 @@ Partial Public Class MainForm
         Dim val As Integer
         Dim val2, Numevents As Integer
         Dim k As Byte
-        Dim lkey As Integer
-        Dim namelen As Integer
-        Dim msglen As Integer
-        Dim EVlength As Integer
-        Dim EVtitle As String
+        Dim eventRegister As Integer
         Dim EVstring As String
-        k = 3   'maxcode
-        namelen = 4
         ' Process FLow Alarm and Diagnostic Event Register
         If (Len(allPiDevices(CurDevInd).FlowAlarmReading) > 0) Then
             ' Only the readings "L" and "H" show the flow alarm in red. Any other non-empty
@@ -382,10 +367,10 @@ Partial Public Class MainForm
             ' string leaves the list's visibility as it was.
             If (CInt("&H" & allPiDevices(CurDevInd).DiagnosticEventReg) > 0) Then
 
-                lkey = "&H" & allPiDevices(CurDevInd).DiagnosticEventReg
+                eventRegister = "&H" & allPiDevices(CurDevInd).DiagnosticEventReg
                 ' The list is rebuilt only when the register value changes. Setting EventCodeHold
                 ' to 0 elsewhere forces a redraw on the next reading.
-                If (EventCodeHold <> lkey) Then
+                If (EventCodeHold <> eventRegister) Then
                     txtEvRegister.Text = "" ' clear text
                     Numevents = 0
 
@@ -395,7 +380,7 @@ Partial Public Class MainForm
                     While (k <= 13)
                         val = 1
                         val2 = val << k
-                        If (val2 And lkey) > 0 Then
+                        If (val2 And eventRegister) > 0 Then
                             EVstring = k.ToString() & Chr(9) & EventCodeDesc(k) & vbCrLf    '.txt-file
                             txtEvRegister.AppendText(EVstring)
                             txtEvRegister.ScrollToCaret()
@@ -420,7 +405,7 @@ Partial Public Class MainForm
                             End If
                         End If
                     End If
-                    EventCodeHold = lkey
+                    EventCodeHold = eventRegister
 
                 End If
 
@@ -545,7 +530,6 @@ Partial Public Class MainForm
                 Me.HWRS485AddressToolStripMenuItem.Enabled = True
                 Me.GlobalCommandsToolStripMenuItem.Enabled = True
                 Me.GasMixtureToolStripMenuItem.Enabled = True
-                Me.GasMixtureToolStripMenuItem.Enabled = True
                 Me.ToolStripComboBox1.Enabled = True
             End If
             If (LoadPSP.ValidStepCounter > 0) Then
@@ -634,17 +618,13 @@ Partial Public Class MainForm
     End Sub
     Private Sub OpenPIdataLogFile()
 
-        Dim FileSavedName As String
-        Dim numL, cc As Integer
+        Dim numL As Integer
         Dim SaveLogPIFile As New SaveFileDialog()
-        Dim OldChr As String
         Dim datestring, flname As String
         Dim flstring As String
         Dim eMsg As Exception
         Dim eMsg2 As Exception
         Dim dtNow As DateTime
-
-        OldChr = "/"
 
         ' Open logfile
         If (PILogFileOpened = False) Then

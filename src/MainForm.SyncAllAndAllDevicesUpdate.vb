@@ -2,8 +2,6 @@ Imports System.IO
 Imports System
 Imports System.IO.Ports
 Imports System.ComponentModel
-Imports BelraTra.ModbusExceptions
-Imports BelraTra.global_variables
 
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
@@ -210,7 +208,6 @@ Partial Public Class MainForm
                         If Not PILogFileHeader Then
                             If Not PIlogStream Is Nothing Then
                                 Dim posVal As Integer
-                                Dim lTmp As Integer
 
                                 Dim checkBitVal As Integer
                                 Dim totalRecPVs As Integer = 0
@@ -243,7 +240,6 @@ Partial Public Class MainForm
                                         tmpstrH = tmpstrH & vbTab & vbTab & vbTab
                                     End If
                                     strTotal1UnitsAllPI = GetTotalUnitsAllPI(AllPIDevIndexes(indw))
-                                    lTmp = 0
                                     For i2 As Integer = 0 To 2
                                         checkBitVal = (CInt(2 ^ i2)) And savedPIlogMask
                                         If checkBitVal > 0 Then
@@ -298,8 +294,6 @@ Partial Public Class MainForm
                                                     End If
                                                     tmpstrH1 = tmpstrH1 & "Flow Alarm"
                                             End Select
-
-                                            lTmp += 1
                                         End If
                                     Next
                                 Next
@@ -388,7 +382,7 @@ Partial Public Class MainForm
                     ' to the device slot.
                     ind = (cont.TabIndex - 50) / 2
                     indTmp = AllPIDevIndexes(ind)
-                    If Len(SetPoint(ind).Text.ToString) > 0 Then
+                    If Len(SetPoint(ind).Text) > 0 Then
 
                         ' On this path the poll timer stays stopped. The polled device is kept in
                         ' AllPIDevIndexHold while CurDevInd points at the target, and
@@ -443,7 +437,7 @@ Partial Public Class MainForm
                 tmrAllPIRead.Stop()
                 ' This single-device variant always reads set point box 0 and sends to the current
                 ' device.
-                If Len(SetPoint(0).Text.ToString) > 0 Then
+                If Len(SetPoint(0).Text) > 0 Then
                     allPiDevices(CurDevInd).SetPoint = Val(SetPoint(0).Text)
                     strCurrentAddress = allGiDevices(CurDevInd).RS845Address
                     SendComandToTxQueue("s," + allPiDevices(CurDevInd).SetPoint)
@@ -457,10 +451,8 @@ Partial Public Class MainForm
         End If
     End Sub
     Friend Sub SetPText_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
-        Dim CancelEvent As Boolean = False
     End Sub
     Friend Sub SetPText_ValidatingCurrent(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
-        Dim CancelEvent As Boolean = False
     End Sub
     Private Sub tmrAllPIRead_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrAllPIRead.Tick
         tmrAllPIRead.Stop()
@@ -484,10 +476,7 @@ Partial Public Class MainForm
     End Sub
 
     Function GetAllPITable() As DataTable
-        Dim imer As Integer
         Dim newRow As DataRow
-        Dim resultArray(1, 1) As String
-        Dim col As System.Drawing.Color
         Dim ind As Integer
         Dim dt As New DataTable
 
@@ -510,7 +499,6 @@ Partial Public Class MainForm
             If indw >= 0 Then
 
                 newRow = dt.NewRow
-                imer = 0
 
                 newRow.Item("Device") = (indw + 1).ToString
                 DeviceNum(ind).Text = (indw + 1).ToString
@@ -597,9 +585,7 @@ Partial Public Class MainForm
         Dim tmpstrV As String
 
         Dim indw As Integer
-        Dim indw1 As Integer
         Dim checkBitVal As Integer
-        Dim checkBitValTest As Integer
         Dim valLen As Integer
 
         If PILogFileOpened Then
@@ -612,11 +598,9 @@ Partial Public Class MainForm
                     ' polled device in AllPIDevIndexes order.
                     tmpstrV = Date.Now.ToString("MM/dd/yyyy HH:mm:ss") + vbTab
                     For indw = 0 To TotalPIDev - 1
-                        indw1 = 0
                         For i2 As Integer = 0 To 2
                             checkBitVal = CInt(2 ^ i2)
-                            checkBitValTest = checkBitVal And savedPIlogMask
-                            If checkBitValTest > 0 Then
+                            If (checkBitVal And savedPIlogMask) > 0 Then
                                 Select Case i2
                                     Case 0
                                         valLen = Len(allPiDevices(AllPIDevIndexes(indw)).VolFlow)
@@ -707,7 +691,6 @@ Partial Public Class MainForm
                                         End If
                                 End Select
                                 j += 1
-                                indw1 += 1
 
                             End If
                         Next

@@ -5,16 +5,6 @@ Partial Public Class MainForm
 
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-    'Required by the Windows Form Designer
-
-#End Region
-
-#Region "Variables"
-
-#End Region
-
     Private Sub CreateRS485DatabaseFile()
         Dim mystyle1 As MsgBoxStyle
         Dim Response1 As MsgBoxResult
@@ -83,24 +73,21 @@ Partial Public Class MainForm
     Private Sub OpenCloseAlarmLogFile()
         Dim mystr As String
         Dim saveFileDialog1 As New SaveFileDialog()
-        Dim mySlash As String
-
-        mySlash = "/" 'Choose Slash appropriately for MS &Unix OS.
 
         If AlarmLogFileOpened = False Then
             saveFileDialog1.Filter = "PRIVORA Alarm Log Files (*.DAL)|*.dal|All Files (*.*)|*.*"
             saveFileDialog1.FilterIndex = 1
             saveFileDialog1.RestoreDirectory = True
 
-            Dim mystr2, mystr2X As String
-            Dim myPosition2 As Integer
+            Dim dateSuffix, mystr2X As String
+            Dim colonPos As Integer
             ' The separator underscore is added only when a serial number exists, so the name
             ' never starts with "_". For example, serial "X:123" gives
             ' "123_MM-dd-yyyy_HH-mm-ss_AlarmLog".
             If Len(allGiDevices(CurDevInd).SerialNumber) > 0 Then
-                mystr2 = Date.Now.ToString("_MM-dd-yyyy_HH-mm-ss")
+                dateSuffix = Date.Now.ToString("_MM-dd-yyyy_HH-mm-ss")
             Else
-                mystr2 = Date.Now.ToString("MM-dd-yyyy_HH-mm-ss")
+                dateSuffix = Date.Now.ToString("MM-dd-yyyy_HH-mm-ss")
             End If
 
             mystr = allGiDevices(CurDevInd).SerialNumber
@@ -110,14 +97,14 @@ Partial Public Class MainForm
             ' no colon is left, which ends the loop, and an empty serial stays empty.
             mystr2X = mystr
             Do
-                myPosition2 = InStr(mystr2X, ":")
-                If myPosition2 Then
-                    mystr2X = Mid(mystr2X, myPosition2 + 1)
+                colonPos = InStr(mystr2X, ":")
+                If colonPos Then
+                    mystr2X = Mid(mystr2X, colonPos + 1)
                 End If
-            Loop Until myPosition2 = 0
+            Loop Until colonPos = 0
             mystr = mystr2X
 
-            saveFileDialog1.FileName = mystr + mystr2 + "_AlarmLog"
+            saveFileDialog1.FileName = mystr + dateSuffix + "_AlarmLog"
 
             Try
 
@@ -510,7 +497,7 @@ Partial Public Class MainForm
     Private Sub rtbMonitor_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs) Handles rtbMonitor.KeyPress
         Dim KeyCode As Integer = Asc(e.KeyChar)
         ' Only Backspace, code 8, is forwarded to the port from this handler.
-        If KeyCode = 8 Then
+        If KeyCode = Keys.Back Then
             UserPort1.WriteToComPort(Chr(8))
         Else
             userKeyPending = True

@@ -4,10 +4,9 @@ Partial Public Class MainForm
 #Region "Menu Bar stuff"
     Private Sub SetSpanToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetSpanToolStripMenuItem.Click
         Dim bText As String
-        Dim iCont As Double = 100
         bText = "WARNING: Proceeding with this may cause loosing of the device original Calibration Parameters!" & Chr(13) & Chr(10) &
                 "Do You Want to perform Gas Linearizer Table Initialization?"
-        Dim i As MsgBoxStyle = MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2
+        Dim style As MsgBoxStyle = MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2
         Dim title As String = "Click [OK] to Proceed, [Cancel] to Quit"
         Dim response As MsgBoxResult
 
@@ -20,7 +19,7 @@ Partial Public Class MainForm
             AccessForm("DisplayStatus", "", Color.Black)
         End If
 
-        response = MsgBox(bText, i, title)
+        response = MsgBox(bText, style, title)
         If response = MsgBoxResult.Ok Then
             ' The flag is set before any command is queued.
             SetSpanActive = True
@@ -42,10 +41,9 @@ Partial Public Class MainForm
 
     Private Sub PIDTuningToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PIDTuningToolStripMenuItem.Click
         Dim bText As String
-        Dim iCont As Double = 100
         bText = "WARNING: Proceeding with this may cause loosing of the device original PID Parameters!" & Chr(13) & Chr(10) &
                 "Do You Want to perform PID Turning?"
-        Dim i As MsgBoxStyle = MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2
+        Dim style As MsgBoxStyle = MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2
         Dim title As String = "Click [OK] to Proceed, [Cancel] to Quit"
         Dim response As MsgBoxResult
 
@@ -56,7 +54,7 @@ Partial Public Class MainForm
             AccessForm("DisplayStatus", "", Color.Black)
         End If
 
-        response = MsgBox(bText, i, title)
+        response = MsgBox(bText, style, title)
         If response = MsgBoxResult.Ok Then
             PID_TuneActive = True
             ' The auto-tune flag and TimerStage are reset so each session starts at stage 0.
@@ -162,12 +160,11 @@ Partial Public Class MainForm
     Private Sub HWRS485AddressToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HWRS485AddressToolStripMenuItem.Click
 
         Dim bText As String
-        Dim iCont As Double = 100
         bText = "WARNING: Make sure only one PRIVORA controller which address is beeing searched or changed is connected to RS-485 bus!" & Chr(13) & Chr(10) &
                 "If more than one Devices are connected to the RS-485 bus you may assign the same address" & Chr(13) & Chr(10) &
                 "  to multiple devices. This will create collision during communication and destroy functionality of the RS-485 bus!" & Chr(13) & Chr(10) &
                 "Do You have only One PRIVORA controller connected to the RS-485 bus?"
-        Dim i As MsgBoxStyle = MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2
+        Dim style As MsgBoxStyle = MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2
         Dim title As String = "Click [OK] to Proceed, [Cancel] to Quit"
         Dim response As MsgBoxResult
 
@@ -178,7 +175,7 @@ Partial Public Class MainForm
             AccessForm("DisplayStatus", "", Color.Black)
         End If
 
-        response = MsgBox(bText, i, title)
+        response = MsgBox(bText, style, title)
         If response = MsgBoxResult.Ok Then
             ' The current address is copied to both strCurrentAddress and the dialog's AddressHold
             ' before the dialog opens.
@@ -261,7 +258,7 @@ Partial Public Class MainForm
 
     Friend Sub InitializeTableLayout()
         Dim i As Integer
-        Dim strGasId As String = ""
+        Dim totalUnits As String = ""
 
         '--- Initialize TableLayout----------------------------------
         lblAllPI_Valve.Location = New Point(610, 22)
@@ -406,8 +403,8 @@ Partial Public Class MainForm
             Totalizer(k).TextAlign = ContentAlignment.BottomLeft
             Totalizer(k).Margin = New System.Windows.Forms.Padding(0, 4, 0, 0)
             If i >= 0 Then
-                strGasId = Total1Panel.GetVolumeBasedEU(ComPorts.allGiDevices(i).VolFlowUnits)
-                Totalizer(k).Text = ComPorts.allPiDevices(i).Total1Reading & " " & strGasId
+                totalUnits = Total1Panel.GetVolumeBasedEU(ComPorts.allGiDevices(i).VolFlowUnits)
+                Totalizer(k).Text = ComPorts.allPiDevices(i).Total1Reading & " " & totalUnits
             End If
             TableLayoutPanel1.Controls.Add(Totalizer(k), 4, k)
         Next
@@ -442,9 +439,8 @@ Partial Public Class MainForm
                     ' takes effect when the list already contains it.
                     ValveMode(k).Items.AddRange(New String() {"Close", "Auto", "Open"})
                     Dim myVM As String = "Close"
-                    Dim GiVM As String = ComPorts.allGiDevices(i).ValveMode
                     ' Any code other than C, A or O shows as "Close".
-                    Select Case GiVM
+                    Select Case ComPorts.allGiDevices(i).ValveMode
                         Case "C"
                             myVM = "Close"
                         Case "A"
@@ -477,9 +473,8 @@ Partial Public Class MainForm
             Dim k As Integer = ((activeControl.TabIndex - 51) / 2)
             Dim i As Integer = AllPIDevIndexes(k)
             If Len(ValveMode(k).SelectedItem.ToString) > 0 Then
-                Dim myNewVm As String = ValveMode(k).SelectedItem.ToString
                 Dim tempVm As String = "C"
-                Select Case myNewVm
+                Select Case ValveMode(k).SelectedItem.ToString
                     Case "Close"
                         tempVm = "C"
                     Case "Auto"

@@ -140,7 +140,7 @@ Partial Public Class MainForm
     'Declare a buffer to hold the incoming data
     Friend IncomingBuffer As String
 
-    Friend myColor As Drawing.Color
+    Friend tqLabelBackColor As Drawing.Color
 
     ''' <summary>
     ''' Starts as True, so the form assumes an RS-232 port until this is changed.
@@ -149,7 +149,7 @@ Partial Public Class MainForm
     Public blFlagCR As Boolean      'Indicates when CR received
 
 
-    Public strRxTerm As String         'The termination string from receipt of a transmission from the PRIVORA device
+    Public strRxMessage As String      'Received text gathered until a CR arrives
     Public strTxTerm As String         'The termination string to use when transmitting a command to the device
     Public CommErrorCounter As Integer = 0
 
