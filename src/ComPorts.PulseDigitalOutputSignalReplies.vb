@@ -358,7 +358,6 @@ Partial Public Class ComPorts
     ''' </summary>
     Friend Function Process_R_Message(ByVal Reply As String) As Boolean
 
-        Dim PtrColon As Integer
         Dim CorrectMsg As Boolean = False
         Dim Delimiter As String = ":"
         Dim ch2, ch3 As String
