@@ -35,7 +35,7 @@ Public Class BusSettingsDialog
         Loop
         For i = 0 To 63
             If i < table.Rows.Count Then
-                ComPorts.allGiDevices(i).RS845Address = table.Rows(i).Item("Address").ToString
+                ComPorts.allGiDevices(i).RS485Address = table.Rows(i).Item("Address").ToString
                 ComPorts.allGiDevices(i).PresentOnBus = table.Rows(i).Item("Active").ToString <> "0"
             Else
                 ComPorts.allGiDevices(i).PresentOnBus = False

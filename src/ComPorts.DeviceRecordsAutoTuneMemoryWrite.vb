@@ -31,7 +31,7 @@ Partial Public Class ComPorts
         Public FlowAlarmLatch As Boolean
 
 
-        Public RS845Address As String
+        Public RS485Address As String
         Public HighTempAlarmLimit As String  'DPP Members
         Public LowTempAlarmLimit As String
         Public TempAlarmDelay As String      'EE# 1

@@ -296,7 +296,7 @@ Partial Public Class ComPorts
                                 ' before the timer restarts so that the next poll goes to the new
                                 ' device.
                                 MainForm.CurDevInd = MainForm.AllPIDevIndexes(MainForm.AllDev)
-                                MainForm.strCurrentAddress = allGiDevices(MainForm.CurDevInd).RS845Address
+                                MainForm.strCurrentAddress = allGiDevices(MainForm.CurDevInd).RS485Address
                                 MainForm.tmrAllPIRead.Start()
                             End If
                         Else

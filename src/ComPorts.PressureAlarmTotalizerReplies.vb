@@ -536,7 +536,7 @@ Partial Public Class ComPorts
                                     ' From here CurDevInd and strCurrentAddress point at the next
                                     ' device, so the next read targets it.
                                     MainForm.CurDevInd = MainForm.AllPIDevIndexes(MainForm.AllDev)
-                                    MainForm.strCurrentAddress = allGiDevices(MainForm.CurDevInd).RS845Address
+                                    MainForm.strCurrentAddress = allGiDevices(MainForm.CurDevInd).RS485Address
 
                                 Catch ex As Exception
                                     DisplayException(ModuleName, ex)

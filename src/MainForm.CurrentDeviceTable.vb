@@ -222,7 +222,7 @@ Partial Public Class MainForm
         Loop While GlobalDevInd < 64 AndAlso Not allGiDevices(GlobalDevInd).PresentOnBus
         ' The reply handlers store the answer under CurDevInd; CurDevIndexTmp is the selected device.
         CurDevInd = If(GlobalDevInd < 64, GlobalDevInd, CurDevIndexTmp)
-        strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+        strCurrentAddress = allGiDevices(CurDevInd).RS485Address
         If GlobalDevInd < 64 Then
             SendComandToTxQueue(GlobalCommand)
         Else

@@ -232,7 +232,7 @@ Partial Public Class MainForm
                         activeDevices += 1
                         BusSettingsDialog.ActiveDeviceNumber += 1
                         ComPorts.allGiDevices(totalDevices).PresentOnBus = True
-                        ComPorts.allGiDevices(totalDevices).RS845Address = row.Item("Address").ToString
+                        ComPorts.allGiDevices(totalDevices).RS485Address = row.Item("Address").ToString
                     End If
                     totalDevices += 1
                 Next
@@ -464,7 +464,7 @@ Partial Public Class MainForm
                             AllDev = 0 'Otherwise reset the device index
                         End If
                         CurDevInd = AllPIDevIndexes(AllDev)
-                        strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
+                        strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
                     Else                         'Remove the faulted Device form the available devices 3/25/11
                         ComPorts.allPiDevices(CurDevInd).ActuallyOnBus = False
                         'Clear Device Indexes Table  'Add 1/22/14
@@ -497,7 +497,7 @@ Partial Public Class MainForm
                             CurDevInd = AllPIDevIndexes(AllDev)
                         End If
                         If CurDevInd >= 0 And CurDevInd < 64 Then
-                            strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
+                            strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
                         End If
                     End If
                     ' Polling resumes only while at least one device remains.
@@ -535,7 +535,7 @@ Partial Public Class MainForm
                 If ProgressBar1.Value > (ProgressBar1.Maximum - 1) Then
                     SyncAllActive = False
                     CurDevInd = CurDevIndexTmp
-                    strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
+                    strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
                 End If
                 If savedErrorRep Then                           'Add 11/24/13
                     ' The box is modal, but the other form timers, such as tmrTxQueue, keep
@@ -551,7 +551,7 @@ Partial Public Class MainForm
                         ComPorts.allPiDevices(CurDevInd).ActuallyOnBus = False     'Set Device status offline
                         SyncAllActive = False
                         CurDevInd = CurDevIndexTmp
-                        strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
+                        strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
                         lblStanby.Text = ""
                         MenuStrip1.Enabled = True
                         ToolStrip1.Enabled = True
@@ -567,7 +567,7 @@ Partial Public Class MainForm
                     ' except that the device is not marked offline.
                     SyncAllActive = False
                     CurDevInd = CurDevIndexTmp
-                    strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
+                    strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
                     lblStanby.Text = ""
                     MenuStrip1.Enabled = True
                     ToolStrip1.Enabled = True

@@ -552,7 +552,7 @@ Partial Public Class MainForm
             ' Restores the device that was current before the all-device run and re-reads its bus
             ' address, so later single-device commands go to that device.
             CurDevInd = CurDevIndexTmp
-            strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+            strCurrentAddress = allGiDevices(CurDevInd).RS485Address
 
         End If
     End Sub

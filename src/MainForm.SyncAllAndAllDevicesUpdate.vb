@@ -76,7 +76,7 @@ Partial Public Class MainForm
             CurDevIndexTmp = CurDevInd
             CurDevInd = 0
             ' strCurrentAddress selects which bus address the queued commands are sent to.
-            strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+            strCurrentAddress = allGiDevices(CurDevInd).RS485Address
             If allGiDevices(CurDevInd).PresentOnBus Then
                 SendComandToTxQueue("mr,1")
                 SendComandToTxQueue("mr,2")
@@ -129,7 +129,7 @@ Partial Public Class MainForm
         ' Each tick handles one slot, from 1 up to LastIndex, which is the highest slot marked
         ' PresentOnBus.
         CurDevInd = CurDevInd + 1
-        strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+        strCurrentAddress = allGiDevices(CurDevInd).RS485Address
         If CurDevInd <= LastIndex Then
             If allGiDevices(CurDevInd).PresentOnBus Then
                 SendComandToTxQueue("mr,1")
@@ -172,7 +172,7 @@ Partial Public Class MainForm
             SyncAllActive = False
 
             CurDevInd = CurDevIndexTmp
-            strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+            strCurrentAddress = allGiDevices(CurDevInd).RS485Address
             ' The last slot is done, so the menus are unlocked and the progress display is hidden
             ' before polling or the mixture dialog starts.
             lblStanby.Text = ""
@@ -332,7 +332,7 @@ Partial Public Class MainForm
                 ' answered. Otherwise tmrAllPIRead is never started.
                 If TotalPIDev > 0 Then
                     CurDevInd = AllPIDevIndexes(AllDev)
-                    strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+                    strCurrentAddress = allGiDevices(CurDevInd).RS485Address
                     tmrAllPIRead.Start()
                 End If
             End If
@@ -392,7 +392,7 @@ Partial Public Class MainForm
                         AllPISPRequest = True
                         AllPIindexHold = CurDevInd
                         CurDevInd = indTmp
-                        strAllPI_SP_Address = allGiDevices(indTmp).RS845Address
+                        strAllPI_SP_Address = allGiDevices(indTmp).RS485Address
                         SendComandToTxQueue("s," + allPiDevices(indTmp).SetPoint)
                     Else
 
@@ -439,7 +439,7 @@ Partial Public Class MainForm
                 ' device.
                 If Len(SetPoint(0).Text) > 0 Then
                     allPiDevices(CurDevInd).SetPoint = Val(SetPoint(0).Text)
-                    strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+                    strCurrentAddress = allGiDevices(CurDevInd).RS485Address
                     SendComandToTxQueue("s," + allPiDevices(CurDevInd).SetPoint)
                 End If
             Else

@@ -179,8 +179,8 @@ Partial Public Class MainForm
         If response = MsgBoxResult.Ok Then
             ' The current address is copied to both strCurrentAddress and the dialog's AddressHold
             ' before the dialog opens.
-            strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
-            HW_RS485Find.AddressHold = ComPorts.allGiDevices(CurDevInd).RS845Address
+            strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
+            HW_RS485Find.AddressHold = ComPorts.allGiDevices(CurDevInd).RS485Address
             HW_RS485Find.ShowDialog()
         End If
 
@@ -492,7 +492,7 @@ Partial Public Class MainForm
                 ' pending valve request.
                 AllPIindexHold = CurDevInd
                 CurDevInd = i
-                strAllPI_VM_Address = ComPorts.allGiDevices(i).RS845Address
+                strAllPI_VM_Address = ComPorts.allGiDevices(i).RS485Address
                 ComPorts.SendComandToTxQueue("v," & ComPorts.allGiDevices(i).ValveMode)
 
             Else

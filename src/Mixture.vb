@@ -19,7 +19,7 @@ Public Class Mixture
             MixtureConfLoaded = False
             MainForm.MixtureActive = False
             MainForm.CurDevInd = MainForm.CurDevIndexTmp
-            MainForm.strCurrentAddress = ComPorts.allGiDevices(MainForm.CurDevInd).RS845Address
+            MainForm.strCurrentAddress = ComPorts.allGiDevices(MainForm.CurDevInd).RS485Address
             Exit Sub
         End If
         TableLayoutPanel1.Controls.Clear()
@@ -64,7 +64,7 @@ Public Class Mixture
         Row = (Row + 1) Mod MainForm.TotalPIDev
         MixDevInd = MainForm.AllPIDevIndexes(Row)
         MainForm.CurDevInd = MixDevInd
-        MainForm.strCurrentAddress = ComPorts.allGiDevices(MixDevInd).RS845Address
+        MainForm.strCurrentAddress = ComPorts.allGiDevices(MixDevInd).RS485Address
         For Each command As String In If(Pending(MixDevInd), New String() {})
             ComPorts.SendComandToTxQueue(command)
         Next
